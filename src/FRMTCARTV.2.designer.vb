@@ -1,0 +1,67 @@
+Imports SytaVan.CLN__STD
+Partial  Class FRMTCARTV
+    Inherits FRM__CHIL
+
+		Public WithEvents grvVar1 As SytaVan.NTSGridView 
+    Public WithEvents grVar2 As SytaVan.NTSGrid
+		Public WithEvents grvVar2 As SytaVan.NTSGridView 
+    Public WithEvents grVar3 As SytaVan.NTSGrid
+		Public WithEvents grvVar3 As SytaVan.NTSGridView 
+    Public WithEvents lbLivello1 As SytaVan.NTSLabel
+    Public WithEvents lbLivello3 As SytaVan.NTSLabel
+    Public WithEvents lbLivello2 As SytaVan.NTSLabel
+    Public WithEvents cmdEspSel As SytaVan.NTSButton
+    Public WithEvents cmdAggiungi As SytaVan.NTSButton
+    Public WithEvents cmdEsplodi As SytaVan.NTSButton
+    Public WithEvents xx_codvar1 As SytaVan.NTSGridColumn
+    Public WithEvents xx_descr1 As SytaVan.NTSGridColumn
+    Public WithEvents xx_codditt1 As SytaVan.NTSGridColumn
+    Public WithEvents xx_codvar2 As SytaVan.NTSGridColumn
+    Public WithEvents xx_descr2 As SytaVan.NTSGridColumn
+    Public WithEvents xx_codditt2 As SytaVan.NTSGridColumn
+    Public WithEvents xx_seleziona1 As SytaVan.NTSGridColumn
+    Public WithEvents xx_seleziona2 As SytaVan.NTSGridColumn
+    Public WithEvents xx_seleziona3 As SytaVan.NTSGridColumn
+    Public WithEvents xx_codvar3 As SytaVan.NTSGridColumn
+    Public WithEvents xx_descr3 As SytaVan.NTSGridColumn
+    Public WithEvents xx_codditt3 As SytaVan.NTSGridColumn
+    Public WithEvents grArtico As SytaVan.NTSGrid
+    Public WithEvents grvArtico As SytaVan.NTSGridView
+    Public WithEvents ar_codvar1 As SytaVan.NTSGridColumn
+	Public WithEvents ar_codvar2 As SytaVan.NTSGridColumn
+	Public WithEvents ar_codvar3 As SytaVan.NTSGridColumn
+    Public WithEvents ar_descr As SytaVan.NTSGridColumn
+    Public WithEvents ar_desint As SytaVan.NTSGridColumn
+    Public WithEvents ar_scomin As SytaVan.NTSGridColumn
+    Public WithEvents ar_scomax As SytaVan.NTSGridColumn
+    Public WithEvents ar_minord As SytaVan.NTSGridColumn
+    Public WithEvents ar_inesaur As SytaVan.NTSGridColumn
+    Public WithEvents ar_note As SytaVan.NTSGridColumn
+    Public WithEvents ar_codart As SytaVan.NTSGridColumn
+    Public WithEvents codditt As SytaVan.NTSGridColumn
+    Public WithEvents tlbFasi As SytaVan.NTSBarMenuItem
+    Public WithEvents tlbDuplica As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbScorteModello As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbScorteVariante As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbDisponibilita As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbDisponibilitaMag As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbApriDistintaBase As SytaVan.NTSBarButtonItem
+    Public WithEvents edAr_anno As SytaVan.NTSTextBoxNum
+    Public WithEvents lbAr_anno As SytaVan.NTSLabel
+    Public WithEvents lbAr_codstag As SytaVan.NTSLabel
+    Public WithEvents edAr_codstag As SytaVan.NTSTextBoxNum
+    Public WithEvents lbXx_codstag As SytaVan.NTSLabel
+    Public WithEvents lbXx_codtagl As SytaVan.NTSLabel
+    Public WithEvents lbAr_codtagl As SytaVan.NTSLabel
+    Public WithEvents edAr_codtagl As SytaVan.NTSTextBoxNum
+    Public WithEvents lbXx_codform As SytaVan.NTSLabel
+    Public WithEvents lbXx_coddire As SytaVan.NTSLabel
+    Public WithEvents lbXx_coddireLabel As SytaVan.NTSLabel
+    Public WithEvents lbXx_codformLabel As SytaVan.NTSLabel
+    Public WithEvents edXx_codform As SytaVan.NTSTextBoxNum
+    Public WithEvents edXx_coddire As SytaVan.NTSTextBoxNum
+    Public WithEvents imArtGif As SytaVan.NTSPictureBox
+    Public WithEvents lbAr_ultfase As SytaVan.NTSLabel
+    Public WithEvents edAr_ultfase As SytaVan.NTSTextBoxNum
+    Public WithEvents ckAr_gesfasi As SytaVan.NTSCheckBox
+End Class
