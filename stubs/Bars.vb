@@ -1,0 +1,186 @@
+' Stands in for the toolbars of the maker's framework (bar manager, bars and items), built on ToolStrip.
+Imports System.Collections.ObjectModel
+Imports System.ComponentModel
+
+Public Class NTSBarManager
+    Inherits Component
+    Private oForm As Control
+    Public ReadOnly Property Bars As NTSBarCollection
+
+    Public Sub New()
+        Bars = New NTSBarCollection(Me)
+    End Sub
+
+    ' The manager's bars are docked at the top of this form.
+    Public Property Form As Control
+        Get
+            Return oForm
+        End Get
+        Set(ByVal value As Control)
+            oForm = value
+            For Each b As NTSBar In Bars
+                NTSColloca(b)
+            Next
+        End Set
+    End Property
+
+    Friend Sub NTSColloca(ByVal b As NTSBar)
+        If oForm Is Nothing OrElse b.Parent IsNot Nothing Then Exit Sub
+        oForm.Controls.Add(b)
+        b.SendToBack()
+    End Sub
+End Class
+
+Public Class NTSBarCollection
+    Inherits Collection(Of NTSBar)
+    Private ReadOnly oManager As NTSBarManager
+
+    Friend Sub New(ByVal manager As NTSBarManager)
+        oManager = manager
+    End Sub
+
+    Public Sub AddRange(ByVal bars As NTSBar())
+        For Each b As NTSBar In bars
+            Add(b)
+        Next
+    End Sub
+
+    Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As NTSBar)
+        MyBase.InsertItem(index, item)
+        oManager.NTSColloca(item)
+    End Sub
+End Class
+
+Public Class NTSBar
+    Inherits ToolStrip
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ' Every item without a tooltip shows its caption.
+    Public Sub NTSSetToolTip()
+        ShowItemToolTips = True
+        NTSTip(Items)
+    End Sub
+
+    Private Shared Sub NTSTip(ByVal items As ToolStripItemCollection)
+        For Each it As ToolStripItem In items
+            If NTSCStr(it.ToolTipText) = "" Then it.ToolTipText = NTSCStr(it.Text).Replace("&", "")
+            If TypeOf it Is ToolStripDropDownItem Then NTSTip(CType(it, ToolStripDropDownItem).DropDownItems)
+        Next
+    End Sub
+End Class
+
+Public Class NTSBarButtonItem
+    Inherits ToolStripButton
+    Private strGlyph As String = ""
+    Public Event ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+
+    Public Property GlyphPath As String
+        Get
+            Return strGlyph
+        End Get
+        Set(ByVal value As String)
+            strGlyph = NTSCStr(value)
+            Dim img As Image = NTSCaricaImmagine(strGlyph)
+            If img IsNot Nothing Then Image = img
+        End Set
+    End Property
+
+    ' What the code sets, not whether the bar happens to be on screen.
+    Public Shadows Property Visible As Boolean
+        Get
+            Return Available
+        End Get
+        Set(ByVal value As Boolean)
+            Available = value
+        End Set
+    End Property
+
+    Protected Overrides Sub OnClick(ByVal e As EventArgs)
+        If Not Enabled Then Exit Sub
+        MyBase.OnClick(e)
+        RaiseEvent ItemClick(Me, New DevExpress.XtraBars.ItemClickEventArgs(Me))
+    End Sub
+End Class
+
+Public Class NTSBarMenuItem
+    Inherits ToolStripMenuItem
+    Private strGlyph As String = ""
+    Public Event ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+
+    Public Property GlyphPath As String
+        Get
+            Return strGlyph
+        End Get
+        Set(ByVal value As String)
+            strGlyph = NTSCStr(value)
+            Dim img As Image = NTSCaricaImmagine(strGlyph)
+            If img IsNot Nothing Then Image = img
+        End Set
+    End Property
+
+    Public Shadows Property Visible As Boolean
+        Get
+            Return Available
+        End Get
+        Set(ByVal value As Boolean)
+            Available = value
+        End Set
+    End Property
+
+    Protected Overrides Sub OnClick(ByVal e As EventArgs)
+        If Not Enabled Then Exit Sub
+        MyBase.OnClick(e)
+        RaiseEvent ItemClick(Me, New DevExpress.XtraBars.ItemClickEventArgs(Me))
+    End Sub
+End Class
+
+Public Class NTSBarSubItem
+    Inherits ToolStripDropDownButton
+    Private strGlyph As String = ""
+    Public Event ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+
+    Public Property GlyphPath As String
+        Get
+            Return strGlyph
+        End Get
+        Set(ByVal value As String)
+            strGlyph = NTSCStr(value)
+            Dim img As Image = NTSCaricaImmagine(strGlyph)
+            If img IsNot Nothing Then Image = img
+        End Set
+    End Property
+
+    Public Shadows Property Visible As Boolean
+        Get
+            Return Available
+        End Get
+        Set(ByVal value As Boolean)
+            Available = value
+        End Set
+    End Property
+
+    Protected Overrides Sub OnClick(ByVal e As EventArgs)
+        If Not Enabled Then Exit Sub
+        MyBase.OnClick(e)
+        RaiseEvent ItemClick(Me, New DevExpress.XtraBars.ItemClickEventArgs(Me))
+    End Sub
+End Class
+
+Public Class SOLNONEXBarManager
+    Inherits NTSBarManager
+End Class
+
+Public Class SOLNONEXBar
+    Inherits NTSBar
+End Class
+
+Public Class SOLNONEXBarButtonItem
+    Inherits NTSBarButtonItem
+End Class
+
+Public Class SOLNONEXBarMenuItem
+    Inherits NTSBarMenuItem
+End Class
