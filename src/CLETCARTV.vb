@@ -577,7 +577,11 @@ Public Class CLETCARTV
     End Function
 
     Private Function Orig(ByVal dtr As DataRow, ByVal strCol As String) As String
-        Return NTSCStr(dtr(strCol, If(dtr.HasVersion(DataRowVersion.Original), DataRowVersion.Original, DataRowVersion.Current)))
+        Return NTSCStr(OrigVal(dtr, strCol))
+    End Function
+
+    Private Function OrigVal(ByVal dtr As DataRow, ByVal strCol As String) As Object
+        Return dtr(strCol, If(dtr.HasVersion(DataRowVersion.Original), DataRowVersion.Original, DataRowVersion.Current))
     End Function
 
     Private Function DsDi(ByVal dtt As DataTable) As DataSet
@@ -622,7 +626,7 @@ Public Class CLETCARTV
         If strOp <> "I" Then
             For i As Integer = 0 To strChiavi.Length - 1
                 strWhere &= If(i = 0, " WHERE ", " AND ") & strChiavi(i) & " = @k" & i
-                cmd.Parameters.AddWithValue("k" & i, Orig(dtr, strChiavi(i)))
+                cmd.Parameters.AddWithValue("k" & i, OrigVal(dtr, strChiavi(i)))
             Next
         End If
         If strOp <> "D" Then

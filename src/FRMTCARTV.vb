@@ -110,7 +110,7 @@ Partial Public Class FRMTCARTV
     End Sub
 
     Public Overridable Function Modificato() As Boolean
-        If nSetStato = 0 Then Return False
+        If nSetStato = 0 Or (nSetStato = 1 And edAr_codart.Text.Trim = "") Then Return False
         dcArtv.EndEdit()
         dcVar1.EndEdit()
         dcVar2.EndEdit()
@@ -119,7 +119,7 @@ Partial Public Class FRMTCARTV
         For Each ds As DataSet In New DataSet() {dsArtv, dsVar1, dsVar2, dsVar3, dsArtico}
             If ds IsNot Nothing AndAlso ds.HasChanges Then Return True
         Next
-        Return nSetStato = 1
+        Return False
     End Function
 
     ' True quando si puo' procedere: nulla da salvare, salvato, oppure modifiche abbandonate
@@ -170,9 +170,10 @@ Partial Public Class FRMTCARTV
         Return VarSalvaModello(dcVar3, dsVar3, 3)
     End Function
 
-    ' Un modello nuovo va salvato per intero prima delle sue varianti
+    ' Un modello nuovo o modificato va salvato per intero prima delle sue varianti (gli articoli ne copiano la testata)
     Public Overridable Function VarSalvaModello(ByVal dcVar As BindingSource, ByVal dsVar As DataSet, ByVal nLiv As Integer) As Boolean
-        If oCleArtv.bNew Then Return Salva()
+        dcArtv.EndEdit()
+        If oCleArtv.bNew OrElse dsArtv.HasChanges Then Return Salva()
         Return VarSalva(dcVar, dsVar, nLiv)
     End Function
 
@@ -372,6 +373,9 @@ Partial Public Class FRMTCARTV
         Dim drvNew As DataRowView = CType(dcVar.AddNew(), DataRowView)
         drvNew("xx_codditt" & nLiv) = DittaCorrente
         drvNew("xx_seleziona" & nLiv) = "N"
+        ' La griglia si posiziona sulla riga nuova, pronta per il codice
+        Dim grVar As NTSGrid = CType(Choose(nLiv, grVar1, grVar2, grVar3), NTSGrid)
+        grVar.CurrentCell = grVar.Rows(dcVar.IndexOf(drvNew)).Cells("xx_codvar" & nLiv)
     End Sub
 
     Public Overridable Sub tlbRecordAggiorna_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbRecordAggiorna.ItemClick
@@ -484,6 +488,22 @@ Partial Public Class FRMTCARTV
                 frmImmagine.Controls.Add(New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom, .Image = imgScheda})
                 frmImmagine.ShowDialog(Me)
             End Using
+        Catch ex As Exception
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+        End Try
+    End Sub
+
+    ' La classificazione si sceglie dallo zoom di ARTCLAS: il nodo scelto da' i codici dei 5 livelli
+    Public Overridable Sub cmdClassifica_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClassifica.Click
+        Try
+            Dim drvArtv As DataRowView = CType(dcArtv.Current, DataRowView)
+            NTSZOOM.strIn = NTSCStr(drvArtv("ar_codcla1"))
+            If Not NTSZOOM.ZoomStrIn("ZOOMARTCLAS", DittaCorrente, New CLE__PATB) Then Exit Sub
+            For i As Integer = 1 To 5
+                drvArtv("ar_codcla" & i) = NTSCStr(NTSZOOM.dtrIn("cl_codcla" & i)).Trim
+            Next
+            dcArtv.EndEdit()
+            CaricaClassificazione()
         Catch ex As Exception
             GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try

@@ -3,6 +3,7 @@ Module Program
     <STAThread()>
     Public Sub Main()
         Application.EnableVisualStyles()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
         Dim oApp As New CLE__APP
         Dim oMenu As New CLE__MENU(oApp)
         Dim frmArtv As New FRMTCARTV

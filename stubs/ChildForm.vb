@@ -99,11 +99,14 @@ Public Class FRM__CHIL
     End Sub
 
     Public Overridable Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As SOLNONEXEventArgs)
+        If Not IsMyThrowRemoteEvent() Then Exit Sub
         If NTSCStr(e.TipoEvento) = "" AndAlso NTSCStr(e.Message) <> "" Then oApp.MsgBoxErr(e.Message)
     End Sub
 
+    ' The entity's events belong to the window in front: the last visible window of the application.
     Public Function IsMyThrowRemoteEvent() As Boolean
-        Return True
+        Dim frmFronte As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso TypeOf f Is FRM__CHIL)
+        Return frmFronte Is Me OrElse (frmFronte Is Nothing AndAlso Not IsDisposed)
     End Function
 
     Public Overridable Sub SOLNONEXProcessStart(ByVal strProgram As String, ByVal strArgs As String)

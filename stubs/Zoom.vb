@@ -3,6 +3,7 @@ Imports System.Configuration
 
 Public Class NTSZOOM
     Public Shared strIn As String = ""
+    Public Shared dtrIn As DataRow
     Friend Shared strFastZoom As String = ""
 
     Private Shared Function NTSConn() As String
@@ -33,6 +34,7 @@ Public Class NTSZOOM
             Dim drv As DataRowView = TryCast(frm.grZoom.CurrentRow.DataBoundItem, DataRowView)
             If drv Is Nothing Then Return False
             strIn = NTSCStr(drv(strCol)).TrimEnd
+            dtrIn = drv.Row
             Return True
         End Using
     End Function

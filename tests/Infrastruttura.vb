@@ -79,6 +79,7 @@ Public Module Prova
     ' Starts the window as Sub Main does, with the test's application stand-in, and shows it.
     Public Function AvviaFinestra(Optional ByVal oApp As CLE__APPTEST = Nothing) As FRMTCARTV
         If oApp Is Nothing Then oApp = New CLE__APPTEST
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
         Dim frmArtv As New FRMTCARTV
         Assert.True(frmArtv.Init(New CLE__MENU(oApp), New CLE__CLDP, oApp.Ditta))
         frmArtv.Show()
