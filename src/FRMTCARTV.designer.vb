@@ -423,6 +423,9 @@ Partial Class FRMTCARTV
 		grVar1.MainView = grvVar1
 		grVar2.MainView = grvVar2
 		grVar3.MainView = grvVar3
+		For Each grVar As NTSGrid In New NTSGrid() {grVar1, grVar2, grVar3}
+			grVar.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+		Next
 		grArtico.MainView = grvArtico
 		grvVar1.Columns.AddRange(New NTSGridColumn() {xx_seleziona1, xx_codvar1, xx_descr1, xx_codditt1})
 		grvVar2.Columns.AddRange(New NTSGridColumn() {xx_seleziona2, xx_codvar2, xx_descr2, xx_codditt2})

@@ -217,6 +217,8 @@ Public Class FRM__CHIL
             AddHandler b.Parse, Sub(s As Object, e As ConvertEventArgs) e.Value = NTSConverti(If(CBool(e.Value), ck.strValTrue, ck.strValFalse), e.DesiredType)
         End If
         c.DataBindings.Add(b)
+        ' A binding writes only from a created control: a field on a page not shown yet gets its handle now.
+        If Not c.IsHandleCreated Then b.Control.Handle.ToString()
     End Sub
 
     ' Text typed in a field → value of the column's type (empty number → 0, empty date → NULL).
