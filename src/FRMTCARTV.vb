@@ -107,6 +107,7 @@ Partial Public Class FRMTCARTV
         CaricaClassificazione()
         CaricaImmagine()
         cmdVisGif2.Enabled = edAr_gif2.Text.Trim <> ""
+        edAr_converp.Enabled = ckAr_staetip.Checked
     End Sub
 
     Public Overridable Function Modificato() As Boolean

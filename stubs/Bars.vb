@@ -1,6 +1,4 @@
 ' Stands in for the toolbars of the maker's framework (bar manager, bars and items), built on ToolStrip.
-Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 
 Public Class NTSBarManager
     Inherits Component
@@ -70,6 +68,15 @@ Public Class NTSBar
             If TypeOf it Is ToolStripDropDownItem Then NTSTip(CType(it, ToolStripDropDownItem).DropDownItems)
         Next
     End Sub
+
+    ' A click on a bar takes no focus: the value being typed in the window's focused grid is written first, as on leaving it.
+    Friend Shared Sub NTSConfermaGriglia(ByVal it As ToolStripItem)
+        Do While it.OwnerItem IsNot Nothing
+            it = it.OwnerItem
+        Loop
+        Dim frm As FRM__CHIL = TryCast(If(it.Owner Is Nothing, Nothing, it.Owner.FindForm()), FRM__CHIL)
+        If frm IsNot Nothing AndAlso TypeOf frm.NTSLastControlFocussed Is DataGridView Then CType(frm.NTSLastControlFocussed, DataGridView).EndEdit()
+    End Sub
 End Class
 
 Public Class NTSBarButtonItem
@@ -100,6 +107,7 @@ Public Class NTSBarButtonItem
 
     Protected Overrides Sub OnClick(ByVal e As EventArgs)
         If Not Enabled Then Exit Sub
+        NTSBar.NTSConfermaGriglia(Me)
         MyBase.OnClick(e)
         RaiseEvent ItemClick(Me, New DevExpress.XtraBars.ItemClickEventArgs(Me))
     End Sub
@@ -132,6 +140,7 @@ Public Class NTSBarMenuItem
 
     Protected Overrides Sub OnClick(ByVal e As EventArgs)
         If Not Enabled Then Exit Sub
+        NTSBar.NTSConfermaGriglia(Me)
         MyBase.OnClick(e)
         RaiseEvent ItemClick(Me, New DevExpress.XtraBars.ItemClickEventArgs(Me))
     End Sub

@@ -1,5 +1,4 @@
 ' Stands in for the maker's framework: the base form of every window, with focus tracking, zoom, Enter-as-Tab and data binding.
-Imports System.ComponentModel
 
 Public Class NTSAppearanceOptions
     Public Property UseBackColor As Boolean

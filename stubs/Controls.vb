@@ -1,7 +1,5 @@
 ' Stands in for the maker's framework: the NTS… controls (labels, buttons, panels, text boxes, check boxes, combos, tabs,
 ' file dialog) and their SOLNONEX… twins.
-Imports System.ComponentModel
-Imports System.Globalization
 
 Public Class NTSLabel
     Inherits Label

@@ -1,7 +1,4 @@
 ' Stands in for the maker's framework and the ERP shell: standard functions, application, menu, call parameters, entity base.
-Imports System.Configuration
-Imports System.Globalization
-Imports System.IO
 Imports Npgsql
 
 Public Module CLN__STD

@@ -1,6 +1,4 @@
 ' Stands in for the maker's framework: grid control, its view and columns, built on a DataGridView.
-Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 
 Public Class NTSGrid
     Inherits DataGridView

@@ -1,5 +1,4 @@
 ' Stands in for the maker's framework zoom: a small modal list of a table's rows from which a code is picked.
-Imports System.Configuration
 
 Public Class NTSZOOM
     Public Shared strIn As String = ""
