@@ -108,6 +108,9 @@ Partial Public Class FRMTCARTV
         CaricaImmagine()
         cmdVisGif2.Enabled = edAr_gif2.Text.Trim <> ""
         edAr_converp.Enabled = ckAr_staetip.Checked
+        ' I campi appena collegati riscrivono i loro valori: la testata aperta non e' una modifica
+        dcArtv.EndEdit()
+        dsArtv.AcceptChanges()
     End Sub
 
     Public Overridable Function Modificato() As Boolean
@@ -214,17 +217,15 @@ Partial Public Class FRMTCARTV
                 If frmAarv.bAarvAnnullato Then Return False
             End If
             If Not oCleArtv.Apri(DittaCorrente, oCleArtv.strArtvCodroot, dsArtv) Then Return False
-            CollegaArtv()
             VarApri()
             ArticoApri()
             If bDuplica Then
                 oCleArtv.Duplica()
                 ArticoNuovo()
-                SetStato(1)
-                edAr_codart.Focus()
-            Else
-                SetStato(2)
             End If
+            CollegaArtv()
+            SetStato(IIf(bDuplica, 1, 2))
+            If bDuplica Then edAr_codart.Focus()
             AggiornaChiaviPannelli()
             Return True
         Catch ex As Exception

@@ -112,7 +112,12 @@ Public Class FRM__CHIL
         Try
             Process.Start(strProgram, strArgs)
         Catch ex As Win32Exception
-            oApp.MsgBoxErr(oApp.Tr(Me, 130500000000000010, "Impossibile avviare |" & strProgram & " " & strArgs & "|: " & ex.Message))
+            ' Windows programs (notepad) are not here: the text file given to them is shown instead
+            If IO.File.Exists(strArgs) Then
+                oApp.MsgBoxInfo(strArgs & vbCrLf & IO.File.ReadAllText(strArgs))
+            Else
+                oApp.MsgBoxErr(oApp.Tr(Me, 130500000000000010, "Impossibile avviare |" & strProgram & " " & strArgs & "|: " & ex.Message))
+            End If
         End Try
     End Sub
 

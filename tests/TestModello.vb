@@ -64,6 +64,7 @@ Public Class TestModello
         Assert.Equal("MAGLIASR", frm.dsArtico.Tables("ARTICO").Rows(0)("ar_codart"))
         Assert.True(frm.tlbCancella.Enabled)
         Assert.False(frm.edAr_codart.Enabled)
+        Assert.False(frm.Modificato())
 
         Esegui("INSERT INTO artico (codditt, ar_codart, ar_descr, ar_codroot, ar_tipotc) VALUES ('DEMO', 'GONNA', 'Gonna', 'GONNA', 'M')")
         Esegui("INSERT INTO barcode (codditt, bc_code, bc_codart) VALUES ('DEMO', '8000000000017', 'MAGLIASR')")
