@@ -171,7 +171,7 @@ Public Class FRM__CHIL
         MyBase.OnKeyUp(e)
         If Not bEnterComeTab OrElse e.Handled OrElse e.KeyData <> Keys.Enter OrElse IsDisposed OrElse Not Visible Then Exit Sub
         Dim c As Control = ActiveControl
-        If c Is Nothing OrElse TypeOf c Is ButtonBase OrElse (TypeOf c Is TextBoxBase AndAlso CType(c, TextBoxBase).Multiline) Then Exit Sub
+        If c Is Nothing OrElse TypeOf c Is ButtonBase Then Exit Sub
         Dim p As Control = c
         While p IsNot Nothing
             If TypeOf p Is DataGridView Then Exit Sub

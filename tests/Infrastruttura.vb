@@ -43,15 +43,7 @@ Public Module Prova
     Public ReadOnly strConn As String = Configuration.ConfigurationManager.ConnectionStrings("Business").ConnectionString
 
     Public Sub Esegui(ByVal strSql As String, ParamArray arValori() As Object)
-        Using dbConn As New NpgsqlConnection(strConn)
-            dbConn.Open()
-            Using dbCmd As New NpgsqlCommand(strSql, dbConn)
-                For i As Integer = 0 To arValori.Length - 1
-                    dbCmd.Parameters.AddWithValue("p" & i, arValori(i))
-                Next
-                dbCmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Valore(strSql, arValori)
     End Sub
 
     Public Function Valore(ByVal strSql As String, ParamArray arValori() As Object) As Object

@@ -262,13 +262,21 @@ Public Class TestLanci
     End Sub
 
     <Fact>
-    Public Sub EtichetteUdcAbilitanoLaConversione()
+    Public Sub EtichetteUdcAbilitanoLaConversioneELeNoteTengonoInvio()
         Using frm As FRMTCARTV = ApriModello(bArticoli:=False)
             Assert.False(frm.edAr_converp.Enabled)
             frm.ckAr_staetip.Checked = True
             Assert.True(frm.edAr_converp.Enabled)
             frm.ckAr_staetip.Checked = False
             Assert.False(frm.edAr_converp.Enabled)
+            ' Enter moves to the next field, except inside the notes.
+            Dim miKeyUp As MethodInfo = GetType(Form).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance)
+            For Each edCampo As TextBox In {frm.edAr_note, frm.edAr_descr}
+                frm.tsArtv.SelectedTabPage = If(edCampo Is frm.edAr_note, frm.NtsTabPage9, frm.NtsTabPage1)
+                edCampo.Focus()
+                miKeyUp.Invoke(frm, {New KeyEventArgs(Keys.Enter)})
+                Assert.Equal(edCampo Is frm.edAr_note, frm.ActiveControl Is edCampo)
+            Next
         End Using
     End Sub
 End Class
