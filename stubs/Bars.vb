@@ -77,6 +77,12 @@ Public Class NTSBar
         Dim frm As FRM__CHIL = TryCast(If(it.Owner Is Nothing, Nothing, it.Owner.FindForm()), FRM__CHIL)
         If frm IsNot Nothing AndAlso TypeOf frm.NTSLastControlFocussed Is DataGridView Then CType(frm.NTSLastControlFocussed, DataGridView).EndEdit()
     End Sub
+
+    Friend Shared Sub NTSGlifo(ByVal it As ToolStripItem, ByRef strGlyph As String, ByVal value As String)
+        strGlyph = NTSCStr(value)
+        Dim img As Image = NTSCaricaImmagine(strGlyph)
+        If img IsNot Nothing Then it.Image = img
+    End Sub
 End Class
 
 Public Class NTSBarButtonItem
@@ -89,9 +95,7 @@ Public Class NTSBarButtonItem
             Return strGlyph
         End Get
         Set(ByVal value As String)
-            strGlyph = NTSCStr(value)
-            Dim img As Image = NTSCaricaImmagine(strGlyph)
-            If img IsNot Nothing Then Image = img
+            NTSBar.NTSGlifo(Me, strGlyph, value)
         End Set
     End Property
 
@@ -123,9 +127,7 @@ Public Class NTSBarMenuItem
             Return strGlyph
         End Get
         Set(ByVal value As String)
-            strGlyph = NTSCStr(value)
-            Dim img As Image = NTSCaricaImmagine(strGlyph)
-            If img IsNot Nothing Then Image = img
+            NTSBar.NTSGlifo(Me, strGlyph, value)
         End Set
     End Property
 
@@ -156,9 +158,7 @@ Public Class NTSBarSubItem
             Return strGlyph
         End Get
         Set(ByVal value As String)
-            strGlyph = NTSCStr(value)
-            Dim img As Image = NTSCaricaImmagine(strGlyph)
-            If img IsNot Nothing Then Image = img
+            NTSBar.NTSGlifo(Me, strGlyph, value)
         End Set
     End Property
 

@@ -1,12 +1,29 @@
 ' Stands in for the maker's price-list, discount and commission panels: a toolbar, a row of filters and a grid of the
 ' article's LISTINI / SCONTI / PROVVIG rows.
 
-Friend Module NTSXX
-    Friend Sub NTSXXComponi(ByVal pn As NTSPanel, ByVal lbTitolo As ToolStripLabel, ByVal items As ToolStripItem(), ByVal filtri As Control(),
-                            ByVal gr As NTSGrid, ByVal grv As NTSGridView, ByVal dc As BindingSource)
-        Dim bar As New NTSBar With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
-        bar.Items.Add(lbTitolo)
-        bar.Items.AddRange(items)
+' What the three panels share: the toolbar with title and exit button, the filters, the grid of the article's rows (read
+' again when article, root or account change) and the button that sends the current row's key to the linked panel.
+Public MustInherit Class NTSXXBASE
+    Inherits NTSPanel
+    Private ReadOnly bar As New NTSBar With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
+    Private ReadOnly lbTitolo As New ToolStripLabel
+    Private strTabella As String = ""
+    Private strPref As String = ""
+    Private dc As BindingSource
+    Private grv As NTSGridView
+    Private oMenu As CLE__MENU
+    Friend strCodart As String = ""
+    Friend strRoot As String = ""
+    Friend nConto As Integer
+
+    Friend Sub NTSComponi(ByVal strTabella As String, ByVal strPref As String, ByVal tlbEsci As NTSBarButtonItem, ByVal filtri As Control(),
+                          ByVal gr As NTSGrid, ByVal grv As NTSGridView, ByVal dc As BindingSource)
+        Me.strTabella = strTabella
+        Me.strPref = strPref
+        Me.grv = grv
+        Me.dc = dc
+        AddHandler tlbEsci.ItemClick, Sub() If FindForm() IsNot Nothing Then FindForm().Close()
+        bar.Items.AddRange(New ToolStripItem() {lbTitolo, tlbEsci})
         Dim fl As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 30, .WrapContents = False}
         fl.Controls.AddRange(filtri)
         gr.Dock = DockStyle.Fill
@@ -15,20 +32,19 @@ Friend Module NTSXX
         gr.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         grv.GridControl = gr
         gr.DataSource = dc
-        pn.Controls.Add(gr)
-        pn.Controls.Add(fl)
-        pn.Controls.Add(bar)
+        Controls.Add(gr)
+        Controls.Add(fl)
+        Controls.Add(bar)
     End Sub
 
-    ' Two radio buttons that exclude each other only (the second one starts checked).
-    Friend Function NTSXXCoppia(ByVal op1 As RadioButton, ByVal op2 As RadioButton) As Control
-        op2.Checked = True
+    ' Two radio buttons that exclude each other only: op1 and a second one, captioned strOp2, that starts checked.
+    Friend Shared Function NTSCoppia(ByVal op1 As RadioButton, ByVal strOp2 As String) As Control
         Dim fl As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False, .Margin = New Padding(0)}
-        fl.Controls.AddRange(New Control() {op1, op2})
+        fl.Controls.AddRange(New Control() {op1, New RadioButton With {.Text = strOp2, .AutoSize = True, .Checked = True}})
         Return fl
     End Function
 
-    Friend Sub NTSXXCombo(ByVal cb As NTSComboBox, ByVal strCaption As String, ByVal ParamArray cv() As String)
+    Friend Shared Sub NTSCombo(ByVal cb As NTSComboBox, ByVal strCaption As String, ByVal ParamArray cv() As String)
         Dim dtt As New DataTable
         dtt.Columns.Add("cod", GetType(String))
         dtt.Columns.Add("val", GetType(String))
@@ -42,9 +58,15 @@ Friend Module NTSXX
         cb.DisplayMember = "val"
     End Sub
 
+    Friend Sub NTSImposta(ByVal oMenu As CLE__MENU, ByVal strCaption As String)
+        Me.oMenu = oMenu
+        lbTitolo.Text = strCaption
+        grv.NTSSetParam(oMenu, strCaption)
+        NTSCarica()
+    End Sub
+
     ' Rows of the article (and of its root) for the company; no key, no rows.
-    Friend Sub NTSXXCarica(ByVal oMenu As CLE__MENU, ByVal strTabella As String, ByVal strPref As String, ByVal strCodart As String,
-                           ByVal strRoot As String, ByVal nConto As Integer, ByVal dc As BindingSource, ByVal grv As NTSGridView)
+    Friend Sub NTSCarica()
         If oMenu Is Nothing Then Exit Sub
         Dim dtt As DataTable
         If strCodart.Trim = "" AndAlso strRoot.Trim = "" Then
@@ -66,41 +88,42 @@ Friend Module NTSXX
         Next
     End Sub
 
-    ' "conto§codart§promo§quantity§date" of the current row ("" when there is none).
-    Friend Function NTSXXChiave(ByVal grv As NTSGridView, ByVal strPref As String, ByVal ckPromo As NTSCheckBox, ByVal opValDay As RadioButton,
-                                ByVal edDtval As NTSTextBoxStr) As String
-        Dim dtr As DataRow = grv.NTSGetCurrentDataRow()
-        If dtr Is Nothing Then Return ""
-        Dim Campo As Func(Of String, Object) = Function(s) If(dtr.Table.Columns.Contains(strPref & "_" & s), dtr(strPref & "_" & s), Nothing)
-        Dim strData As String = edDtval.Text.Trim
-        If Not opValDay.Checked OrElse strData = "" Then
-            strData = If(NTSCStr(Campo("datagg")) = "", Date.Today, NTSCDate(Campo("datagg"))).ToShortDateString
-        End If
-        Return NTSCStr(Campo("conto")) & "§" & NTSCStr(Campo("codart")) & "§" & ckPromo.Checked.ToString & "§" &
-               NTSCDec(Campo("daquant")).ToString("0.#########") & "§" & strData
-    End Function
-
-    Friend Sub NTSXXAvviso(ByVal oMenu As CLE__MENU, ByVal pn As Control, ByVal strMsg As String)
-        If oMenu IsNot Nothing Then oMenu.App.MsgBoxInfo(oMenu.App.Tr(pn, 130500000000000040, strMsg))
+    Friend Sub NTSCollegato(ByVal strCaption As String, ByVal strAvviso As String, ByVal ckPromo As NTSCheckBox, ByVal opValDay As RadioButton,
+                            ByVal edDtval As NTSTextBoxStr, ByVal vai As Action(Of NTSEventArgs))
+        Dim tlb As New NTSBarButtonItem With {.Text = strCaption}
+        AddHandler tlb.ItemClick, Sub() NTSVai(strAvviso, ckPromo, opValDay, edDtval, vai)
+        bar.Items.Add(tlb)
     End Sub
 
-    Friend Sub NTSXXErrore(ByVal oMenu As CLE__MENU, ByVal pn As Control, ByVal ex As Exception)
-        If oMenu Is Nothing Then Exit Sub
-        GestError(ex, pn.FindForm(), "", oMenu.App.InfoError, oMenu.App.ErrorLogFile, True)
+    ' The current row's key, "conto§codart§promo§quantity§date", goes to the linked panel; with no row, a warning.
+    Private Sub NTSVai(ByVal strAvviso As String, ByVal ckPromo As NTSCheckBox, ByVal opValDay As RadioButton, ByVal edDtval As NTSTextBoxStr,
+                       ByVal vai As Action(Of NTSEventArgs))
+        Try
+            Dim dtr As DataRow = grv.NTSGetCurrentDataRow()
+            If dtr Is Nothing Then
+                If oMenu IsNot Nothing Then oMenu.App.MsgBoxInfo(oMenu.App.Tr(Me, 130500000000000040, strAvviso))
+                Exit Sub
+            End If
+            Dim Campo As Func(Of String, Object) = Function(s) If(dtr.Table.Columns.Contains(strPref & "_" & s), dtr(strPref & "_" & s), Nothing)
+            Dim strData As String = edDtval.Text.Trim
+            If Not opValDay.Checked OrElse strData = "" Then
+                strData = If(NTSCStr(Campo("datagg")) = "", Date.Today, NTSCDate(Campo("datagg"))).ToShortDateString
+            End If
+            vai(New NTSEventArgs("", NTSCStr(Campo("conto")) & "§" & NTSCStr(Campo("codart")) & "§" & ckPromo.Checked.ToString & "§" &
+                                 NTSCDec(Campo("daquant")).ToString("0.#########") & "§" & strData))
+        Catch ex As Exception
+            If oMenu IsNot Nothing Then GestError(ex, FindForm(), "", oMenu.App.InfoError, oMenu.App.ErrorLogFile, True)
+        End Try
     End Sub
-End Module
+End Class
 
 Public Class NTSXXLIST
-    Inherits NTSPanel
+    Inherits NTSXXBASE
     Public WithEvents tlbListEsci As New NTSBarButtonItem With {.Text = "Esci"}
-    Private WithEvents tlbCollegato As New NTSBarButtonItem With {.Text = "Sconto collegato"}
-    Private ReadOnly lbTitolo As New ToolStripLabel
     Public ckPromo As New NTSCheckBox With {.Text = "Promozioni", .AutoSize = True}
     Public opValDay As New RadioButton With {.Text = "Validi al", .AutoSize = True}
-    Private ReadOnly opValTutti As New RadioButton With {.Text = "Tutti", .AutoSize = True}
     Public edDtval As New NTSTextBoxStr With {.Width = 80}
     Public opValEur As New RadioButton With {.Text = "Euro", .AutoSize = True}
-    Private ReadOnly opValValuta As New RadioButton With {.Text = "Valuta", .AutoSize = True}
     Public edCodvalu As New NTSTextBoxNum With {.Width = 50}
     Public cbTipolistino As New NTSComboBox With {.Width = 110}
     Public dcList As New BindingSource
@@ -108,24 +131,18 @@ Public Class NTSXXLIST
     Public grvList As New NTSGridView
     Public LcTipo As String = " "
     Public Event VaiScontoCollegato(ByVal sender As Object, ByRef e As NTSEventArgs)
-    Private oMenu As CLE__MENU
-    Private strCodart As String = ""
-    Private strRoot As String = ""
-    Private nConto As Integer
 
     Public Sub New()
-        NTSXXCombo(cbTipolistino, "Tipo listino", "C", "Clienti", "F", "Fornitori")
-        NTSXXComponi(Me, lbTitolo, New ToolStripItem() {tlbListEsci, tlbCollegato},
-                     New Control() {ckPromo, NTSXXCoppia(opValDay, opValTutti), edDtval, NTSXXCoppia(opValEur, opValValuta), edCodvalu, cbTipolistino},
-                     grList, grvList, dcList)
+        NTSCombo(cbTipolistino, "Tipo listino", "C", "Clienti", "F", "Fornitori")
+        NTSComponi("LISTINI", "lc", tlbListEsci,
+                   New Control() {ckPromo, NTSCoppia(opValDay, "Tutti"), edDtval, NTSCoppia(opValEur, "Valuta"), edCodvalu, cbTipolistino},
+                   grList, grvList, dcList)
+        NTSCollegato("Sconto collegato", "Posizionarsi su una riga del listino.", ckPromo, opValDay, edDtval, Sub(ev) RaiseEvent VaiScontoCollegato(Me, ev))
         opValEur.Checked = True
     End Sub
 
     Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strModulo As String, ByVal x As Object)
-        Me.oMenu = oMenu
-        lbTitolo.Text = strCaption
-        grvList.NTSSetParam(oMenu, strCaption)
-        NTSXXCarica(oMenu, "LISTINI", "lc", strCodart, strRoot, nConto, dcList, grvList)
+        NTSImposta(oMenu, strCaption)
     End Sub
 
     Public Property LcCodart As String
@@ -134,7 +151,7 @@ Public Class NTSXXLIST
         End Get
         Set(ByVal value As String)
             strCodart = NTSCStr(value)
-            NTSXXCarica(oMenu, "LISTINI", "lc", strCodart, strRoot, nConto, dcList, grvList)
+            NTSCarica()
         End Set
     End Property
 
@@ -144,7 +161,7 @@ Public Class NTSXXLIST
         End Get
         Set(ByVal value As String)
             strRoot = NTSCStr(value)
-            NTSXXCarica(oMenu, "LISTINI", "lc", strCodart, strRoot, nConto, dcList, grvList)
+            NTSCarica()
         End Set
     End Property
 
@@ -154,36 +171,16 @@ Public Class NTSXXLIST
         End Get
         Set(ByVal value As Integer)
             nConto = value
-            NTSXXCarica(oMenu, "LISTINI", "lc", strCodart, strRoot, nConto, dcList, grvList)
+            NTSCarica()
         End Set
     End Property
-
-    Private Sub tlbCollegato_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbCollegato.ItemClick
-        Try
-            Dim ev As New NTSEventArgs("", NTSXXChiave(grvList, "lc", ckPromo, opValDay, edDtval))
-            If ev.Message = "" Then
-                NTSXXAvviso(oMenu, Me, "Posizionarsi su una riga del listino.")
-            Else
-                RaiseEvent VaiScontoCollegato(Me, ev)
-            End If
-        Catch ex As Exception
-            NTSXXErrore(oMenu, Me, ex)
-        End Try
-    End Sub
-
-    Private Sub tlbListEsci_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbListEsci.ItemClick
-        If FindForm() IsNot Nothing Then FindForm().Close()
-    End Sub
 End Class
 
 Public Class NTSXXSCON
-    Inherits NTSPanel
+    Inherits NTSXXBASE
     Public WithEvents tlbScontiEsci As New NTSBarButtonItem With {.Text = "Esci"}
-    Private WithEvents tlbCollegato As New NTSBarButtonItem With {.Text = "Listino collegato"}
-    Private ReadOnly lbTitolo As New ToolStripLabel
     Public ckPromo As New NTSCheckBox With {.Text = "Promozioni", .AutoSize = True}
     Public opValDay As New RadioButton With {.Text = "Validi al", .AutoSize = True}
-    Private ReadOnly opValTutti As New RadioButton With {.Text = "Tutti", .AutoSize = True}
     Public edDtval As New NTSTextBoxStr With {.Width = 80}
     Public cbTiposconti As New NTSComboBox With {.Width = 140}
     Public dcScon As New BindingSource
@@ -193,22 +190,15 @@ Public Class NTSXXSCON
     Public SoClasseCli As Integer
     Public SoClasseArt As Integer
     Public Event VaiListinoCollegato(ByVal sender As Object, ByRef e As NTSEventArgs)
-    Private oMenu As CLE__MENU
-    Private strCodart As String = ""
-    Private strRoot As String = ""
-    Private nConto As Integer
 
     Public Sub New()
-        NTSXXCombo(cbTiposconti, "Tipo sconti", "1", "Articolo", "2", "Classe articolo", "3", "Cliente", "4", "Cliente/articolo")
-        NTSXXComponi(Me, lbTitolo, New ToolStripItem() {tlbScontiEsci, tlbCollegato},
-                     New Control() {ckPromo, NTSXXCoppia(opValDay, opValTutti), edDtval, cbTiposconti}, grScon, grvScon, dcScon)
+        NTSCombo(cbTiposconti, "Tipo sconti", "1", "Articolo", "2", "Classe articolo", "3", "Cliente", "4", "Cliente/articolo")
+        NTSComponi("SCONTI", "so", tlbScontiEsci, New Control() {ckPromo, NTSCoppia(opValDay, "Tutti"), edDtval, cbTiposconti}, grScon, grvScon, dcScon)
+        NTSCollegato("Listino collegato", "Posizionarsi su una riga degli sconti.", ckPromo, opValDay, edDtval, Sub(ev) RaiseEvent VaiListinoCollegato(Me, ev))
     End Sub
 
     Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strModulo As String, ByVal x As Object)
-        Me.oMenu = oMenu
-        lbTitolo.Text = strCaption
-        grvScon.NTSSetParam(oMenu, strCaption)
-        NTSXXCarica(oMenu, "SCONTI", "so", strCodart, strRoot, nConto, dcScon, grvScon)
+        NTSImposta(oMenu, strCaption)
     End Sub
 
     Public Property SoCodart As String
@@ -217,7 +207,7 @@ Public Class NTSXXSCON
         End Get
         Set(ByVal value As String)
             strCodart = NTSCStr(value)
-            NTSXXCarica(oMenu, "SCONTI", "so", strCodart, strRoot, nConto, dcScon, grvScon)
+            NTSCarica()
         End Set
     End Property
 
@@ -227,7 +217,7 @@ Public Class NTSXXSCON
         End Get
         Set(ByVal value As String)
             strRoot = NTSCStr(value)
-            NTSXXCarica(oMenu, "SCONTI", "so", strCodart, strRoot, nConto, dcScon, grvScon)
+            NTSCarica()
         End Set
     End Property
 
@@ -237,32 +227,14 @@ Public Class NTSXXSCON
         End Get
         Set(ByVal value As Integer)
             nConto = value
-            NTSXXCarica(oMenu, "SCONTI", "so", strCodart, strRoot, nConto, dcScon, grvScon)
+            NTSCarica()
         End Set
     End Property
-
-    Private Sub tlbCollegato_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbCollegato.ItemClick
-        Try
-            Dim ev As New NTSEventArgs("", NTSXXChiave(grvScon, "so", ckPromo, opValDay, edDtval))
-            If ev.Message = "" Then
-                NTSXXAvviso(oMenu, Me, "Posizionarsi su una riga degli sconti.")
-            Else
-                RaiseEvent VaiListinoCollegato(Me, ev)
-            End If
-        Catch ex As Exception
-            NTSXXErrore(oMenu, Me, ex)
-        End Try
-    End Sub
-
-    Private Sub tlbScontiEsci_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbScontiEsci.ItemClick
-        If FindForm() IsNot Nothing Then FindForm().Close()
-    End Sub
 End Class
 
 Public Class NTSXXPROV
-    Inherits NTSPanel
+    Inherits NTSXXBASE
     Public WithEvents tlbProvEsci As New NTSBarButtonItem With {.Text = "Esci"}
-    Private ReadOnly lbTitolo As New ToolStripLabel
     Public dcProv As New BindingSource
     Public grProv As New NTSGrid
     Public grvProv As New NTSGridView
@@ -270,20 +242,13 @@ Public Class NTSXXPROV
     Public PerCodcage As Integer
     Public PerClasseCli As Integer
     Public PerClasseArt As Integer
-    Private oMenu As CLE__MENU
-    Private strCodart As String = ""
-    Private strRoot As String = ""
-    Private nConto As Integer
 
     Public Sub New()
-        NTSXXComponi(Me, lbTitolo, New ToolStripItem() {tlbProvEsci}, New Control() {}, grProv, grvProv, dcProv)
+        NTSComponi("PROVVIG", "pe", tlbProvEsci, New Control() {}, grProv, grvProv, dcProv)
     End Sub
 
     Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strModulo As String, ByVal x As Object)
-        Me.oMenu = oMenu
-        lbTitolo.Text = strCaption
-        grvProv.NTSSetParam(oMenu, strCaption)
-        NTSXXCarica(oMenu, "PROVVIG", "pe", strCodart, strRoot, nConto, dcProv, grvProv)
+        NTSImposta(oMenu, strCaption)
     End Sub
 
     Public Property PerCodart As String
@@ -292,7 +257,7 @@ Public Class NTSXXPROV
         End Get
         Set(ByVal value As String)
             strCodart = NTSCStr(value)
-            NTSXXCarica(oMenu, "PROVVIG", "pe", strCodart, strRoot, nConto, dcProv, grvProv)
+            NTSCarica()
         End Set
     End Property
 
@@ -302,7 +267,7 @@ Public Class NTSXXPROV
         End Get
         Set(ByVal value As String)
             strRoot = NTSCStr(value)
-            NTSXXCarica(oMenu, "PROVVIG", "pe", strCodart, strRoot, nConto, dcProv, grvProv)
+            NTSCarica()
         End Set
     End Property
 
@@ -312,11 +277,7 @@ Public Class NTSXXPROV
         End Get
         Set(ByVal value As Integer)
             nConto = value
-            NTSXXCarica(oMenu, "PROVVIG", "pe", strCodart, strRoot, nConto, dcProv, grvProv)
+            NTSCarica()
         End Set
     End Property
-
-    Private Sub tlbProvEsci_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbProvEsci.ItemClick
-        If FindForm() IsNot Nothing Then FindForm().Close()
-    End Sub
 End Class
