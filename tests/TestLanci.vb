@@ -1,6 +1,4 @@
 ' Issue 5: launches of the suite's programs, lookups, classification, images and price-list panels (jobs 25-33, 36-39).
-Imports System.IO
-Imports System.Reflection
 
 Public Class TestLanci
 
