@@ -6,7 +6,6 @@ Partial Public Class FRMMGARTA
 	Public strArtaCodart As String = ""
 	Public strArtaDesart As String = ""
 	Public dsArta As DataSet
-	Public bArtaChiudi As Boolean
 
 	Public Function Init(ByRef Menu As CLE__MENU, ByRef Param As CLE__CLDP, Optional ByVal Ditta As String = "", Optional ByRef SharedControls As CLE__EVNT = Nothing) As Boolean
 		oMenu = Menu
@@ -44,7 +43,6 @@ Partial Public Class FRMMGARTA
 			lbXx_codart.Text = strArtaCodart
 			lbXx_desart.Text = strArtaDesart
 			If Not oCleArtv.ArtacceApri(DittaCorrente, strArtaCodart, dsArta) Then
-				bArtaChiudi = True
 				Me.Close()
 				Exit Sub
 			End If
@@ -166,8 +164,6 @@ Partial Public Class FRMMGARTA
 
 	Public Overridable Sub cmdEsci_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEsci.Click
 		Try
-			If Not ChiediSalvataggio() Then Exit Sub
-			bArtaChiudi = True
 			Me.Close()
 		Catch ex As Exception
 			GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
@@ -176,7 +172,7 @@ Partial Public Class FRMMGARTA
 
 	Public Overridable Sub FRMMGARTA_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 		Try
-			If Not bArtaChiudi AndAlso Not ChiediSalvataggio() Then e.Cancel = True
+			If Not ChiediSalvataggio() Then e.Cancel = True
 		Catch ex As Exception
 			GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
 		End Try
