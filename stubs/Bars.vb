@@ -151,7 +151,6 @@ End Class
 Public Class NTSBarSubItem
     Inherits ToolStripDropDownButton
     Private strGlyph As String = ""
-    Public Event ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
 
     Public Property GlyphPath As String
         Get
@@ -161,21 +160,6 @@ Public Class NTSBarSubItem
             NTSBar.NTSGlifo(Me, strGlyph, value)
         End Set
     End Property
-
-    Public Shadows Property Visible As Boolean
-        Get
-            Return Available
-        End Get
-        Set(ByVal value As Boolean)
-            Available = value
-        End Set
-    End Property
-
-    Protected Overrides Sub OnClick(ByVal e As EventArgs)
-        If Not Enabled Then Exit Sub
-        MyBase.OnClick(e)
-        RaiseEvent ItemClick(Me, New DevExpress.XtraBars.ItemClickEventArgs(Me))
-    End Sub
 End Class
 
 Public Class SOLNONEXBarManager
