@@ -257,10 +257,10 @@ Partial Public Class FRMTCARTV
                 ' least one assignment differs from the previous value, whatever it was, so the
                 ' change handling runs and the display reloads. Example: with 1 the first step
                 ' changes it, with 0 the second step does.
-                idArticoBase = NTSCInt(Me.edAr_converp.Text)
+                Dim strConverp As String = Me.edAr_converp.Text
                 edAr_converp.NTSTextDB = "0"
                 edAr_converp.NTSTextDB = "1"
-                edAr_converp.NTSTextDB = idArticoBase.ToString
+                edAr_converp.NTSTextDB = strConverp
             End If
 
         Catch ex As Exception

@@ -114,7 +114,7 @@ Partial Public Class FRMTCARTV
     End Sub
 
     Public Overridable Function Modificato() As Boolean
-        If nSetStato = 0 Or (nSetStato = 1 And edAr_codart.Text.Trim = "") Then Return False
+        If nSetStato = 0 Then Return False
         dcArtv.EndEdit()
         dcVar1.EndEdit()
         dcVar2.EndEdit()
@@ -140,7 +140,7 @@ Partial Public Class FRMTCARTV
 
     Public Overridable Function Salva() As Boolean
         Try
-            If Not Modificato() Then Return True
+            If nSetStato <> 1 And Not Modificato() Then Return True
             If edAr_codart.Text.Trim = "" Then
                 oApp.MsgBoxErr(oApp.Tr(Me, 130953100000000002, "Codice articolo obbligatorio."))
                 Return False

@@ -221,6 +221,11 @@ Public Class FRM__CHIL
             AddHandler b.Parse, Sub(s As Object, e As ConvertEventArgs) e.Value = NTSConverti(If(CBool(e.Value), ck.strValTrue, ck.strValFalse), e.DesiredType)
         End If
         c.DataBindings.Add(b)
+        ' With no row left to show, the field shows nothing.
+        AddHandler bs.ListChanged, Sub(s As Object, e As ListChangedEventArgs)
+                                       If bs.Count > 0 OrElse b.Control IsNot c Then Exit Sub
+                                       If TypeOf c Is NTSCheckBox Then CType(c, NTSCheckBox).Checked = False Else If TypeOf c Is NTSComboBox Then CType(c, NTSComboBox).SelectedIndex = -1 Else c.Text = ""
+                                   End Sub
         ' A binding writes only from a created control: a field on a page not shown yet gets its handle now.
         If Not c.IsHandleCreated Then b.Control.Handle.ToString()
     End Sub

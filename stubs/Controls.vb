@@ -179,6 +179,17 @@ Public Class NTSTextBox
         Return ""
     End Function
 
+    ' Text set by the program, not typed: the check of an emptied field starts from it.
+    Public Overrides Property Text As String
+        Get
+            Return MyBase.Text
+        End Get
+        Set(ByVal value As String)
+            MyBase.Text = value
+            NTSOldValue = MyBase.Text
+        End Set
+    End Property
+
     Protected Overrides Sub OnEnter(ByVal e As EventArgs)
         NTSOldValue = Text
         MyBase.OnEnter(e)

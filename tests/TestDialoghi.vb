@@ -53,6 +53,7 @@ Public Class TestDialoghi
 
         Esegui("INSERT INTO tabaext (codditt, tb_campo, tb_descr) VALUES ('DEMO', 'ar_xdescr1', 'Materiale')")
         Dim dtt As DataTable = frm.dsArtico.Tables("ARTICO")
+        frm.edAr_converp.Text = "2,5"
         For Each strValore As String In {"Lana", "Cotone"}
             AllApertura(Of FRMMGANEX)(Sub(d)
                                           d.edAx_descr1.Text = strValore
@@ -64,5 +65,6 @@ Public Class TestDialoghi
         Next
         frm.tlbSalva.PerformClick()
         Assert.Equal(2, Conta("SELECT count(*) FROM artico WHERE ar_xdescr1 = 'Cotone'"))
+        Assert.Equal(2.5D, CDec(Valore("SELECT ar_converp FROM artico WHERE ar_codart = 'MAGLIA'")))
     End Sub
 End Class

@@ -26,7 +26,12 @@ Public Class TestModello
 
     <Fact>
     Public Sub NuovoESalvaScriveIlModello()
+        CreaModello("GONNA", {}, {})
+        ApriConDialogo("GONNA", "")
+        frm.edAr_descr.Focus()
         frm.tlbNuovo.PerformClick()
+        Assert.Empty(oApp.lstMessaggi)
+        Assert.Equal("", frm.edAr_descr.Text)
         Assert.True(frm.oCleArtv.bNew)
         Assert.True(frm.edAr_codart.Enabled)
         Assert.True(frm.tlbSalva.Enabled)
@@ -43,6 +48,8 @@ Public Class TestModello
     Public Sub SalvaRifiutaDescrizioneVuotaECodiceEsistente()
         CreaModello("MAGLIA", {}, {})
         frm.tlbNuovo.PerformClick()
+        frm.tlbSalva.PerformClick()
+        Assert.Equal("Codice articolo obbligatorio.", oApp.UltimoMessaggio)
         frm.edAr_codart.Text = "GONNA"
         frm.tlbSalva.PerformClick()
         Assert.Contains("Descrizione", oApp.UltimoMessaggio)
@@ -144,6 +151,7 @@ Public Class TestModello
         Assert.Equal(0, Conta("SELECT (SELECT count(*) FROM artico) + (SELECT count(*) FROM artvar)"))
         Assert.Equal(0, frm.nSetStato)
         Assert.False(frm.tlbSalva.Enabled)
+        Assert.Equal("", frm.edAr_codart.Text & frm.edAr_descr.Text)
     End Sub
 
     <Fact>
@@ -157,6 +165,8 @@ Public Class TestModello
         Assert.True(frm.oCleArtv.bNew)
         Assert.Equal("", frm.edAr_codart.Text)
         Assert.Equal("Modello MAGLIA", frm.edAr_descr.Text)
+        frm.tlbSalva.PerformClick()
+        Assert.Equal("Codice articolo obbligatorio.", oApp.UltimoMessaggio)
         frm.edAr_codart.Text = "FELPA"
         frm.tlbSalva.PerformClick()
         Assert.Equal("PZ", Valore("SELECT ar_unmis FROM artico WHERE ar_codart = 'FELPA' AND ar_tipotc = 'M'"))
@@ -181,15 +191,20 @@ Public Class TestModello
 
     <Fact>
     Public Sub EsciOffreDiSalvare()
+        Dim frmNuovo As FRMTCARTV = AvviaFinestra(oApp)
+        frmNuovo.tlbNuovo.PerformClick()
+        frmNuovo.tlbEsci.PerformClick()
+        Assert.False(frmNuovo.Visible)
         frm.tlbNuovo.PerformClick()
-        frm.edAr_codart.Text = "GONNA"
         frm.edAr_descr.Text = "Gonna"
         oApp.RispostaSiNo = DialogResult.Cancel
         frm.tlbEsci.PerformClick()
         Assert.True(frm.Visible)
+        frm.edAr_codart.Text = "GONNA"
         oApp.RispostaSiNo = DialogResult.Yes
         frm.tlbEsci.PerformClick()
         Assert.False(frm.Visible)
+        Assert.Equal(2, oApp.lstMessaggi.Count)
         Assert.Equal(1, Conta("SELECT count(*) FROM artico WHERE ar_codart = 'GONNA'"))
     End Sub
 End Class
