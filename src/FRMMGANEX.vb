@@ -133,38 +133,14 @@ Partial Public Class FRMMGANEX
 		Next
 	End Sub
 
-	' Shows only the configured fields, column after column without gaps, and fits the dialog to them.
+	' Shows only the configured fields.
 	Public Overridable Sub Disponi()
-		Dim ctrl As Control
 		Dim bConfigurato As Boolean
-		Dim nColonna As Integer = -1
-		Dim nX As Integer = -322
-		Dim nY As Integer = 10
-		Dim nFondo As Integer = 10
 		For Each strCampo As String In Campi()
-			ctrl = Controllo(strCampo)
 			bConfigurato = Configurazione(strCampo) IsNot Nothing
-			ctrl.Visible = bConfigurato
+			Controllo(strCampo).Visible = bConfigurato
 			If Etichetta(strCampo) IsNot Nothing Then Etichetta(strCampo).Visible = bConfigurato
-			If Not bConfigurato Then Continue For
-			If ctrl.Left \ 330 <> nColonna Then
-				nColonna = ctrl.Left \ 330
-				nX += 330
-				nY = 10
-			End If
-			If Etichetta(strCampo) Is Nothing Then
-				ctrl.Location = New Point(nX, nY)
-			Else
-				Etichetta(strCampo).Location = New Point(nX, nY + 3)
-				ctrl.Location = New Point(nX + 122, nY)
-			End If
-			nY += ctrl.Height + 6
-			nFondo = Math.Max(nFondo, nY)
 		Next
-		nX = Math.Max(nX + 322, 230)
-		cmdAnnulla.Location = New Point(nX - cmdAnnulla.Width, nFondo + 4)
-		cmdOk.Location = New Point(cmdAnnulla.Left - cmdOk.Width - 6, nFondo + 4)
-		Me.ClientSize = New Size(nX + 8, cmdOk.Bottom + 8)
 	End Sub
 
 	Public Overridable Sub FRMMGANEX_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -131,15 +131,6 @@ Public Class NTSBarMenuItem
         End Set
     End Property
 
-    Public Shadows Property Visible As Boolean
-        Get
-            Return Available
-        End Get
-        Set(ByVal value As Boolean)
-            Available = value
-        End Set
-    End Property
-
     Protected Overrides Sub OnClick(ByVal e As EventArgs)
         If Not Enabled Then Exit Sub
         NTSBar.NTSConfermaGriglia(Me)

@@ -221,7 +221,7 @@ Public Class FRM__CHIL
             AddHandler b.Parse, Sub(s As Object, e As ConvertEventArgs) e.Value = NTSConverti(If(CBool(e.Value), ck.strValTrue, ck.strValFalse), e.DesiredType)
         End If
         c.DataBindings.Add(b)
-        ' With no row left to show, the field shows nothing.
+        ' No row left: the field shows nothing.
         AddHandler bs.ListChanged, Sub(s As Object, e As ListChangedEventArgs)
                                        If bs.Count > 0 OrElse b.Control IsNot c Then Exit Sub
                                        If TypeOf c Is NTSCheckBox Then CType(c, NTSCheckBox).Checked = False Else If TypeOf c Is NTSComboBox Then CType(c, NTSComboBox).SelectedIndex = -1 Else c.Text = ""

@@ -179,7 +179,7 @@ Public Class NTSTextBox
         Return ""
     End Function
 
-    ' Text set by the program, not typed: the check of an emptied field starts from it.
+    ' Text set by the program: the check of an emptied field starts from it.
     Public Overrides Property Text As String
         Get
             Return MyBase.Text
@@ -301,15 +301,6 @@ Public Class NTSCheckBox
         Me.strValTrue = NTSCStr(strValTrue)
         Me.strValFalse = NTSCStr(strValFalse)
     End Sub
-
-    Public Property NTSValue As String
-        Get
-            Return If(Checked, strValTrue, strValFalse)
-        End Get
-        Set(ByVal value As String)
-            Checked = (NTSCStr(value).Trim = strValTrue.Trim)
-        End Set
-    End Property
 End Class
 
 Public Class NTSComboBox
@@ -342,15 +333,6 @@ Public Class NTSOpenFileDialog
         End Get
         Set(ByVal value As String)
             dlg.FileName = value
-        End Set
-    End Property
-
-    Public Property Title As String
-        Get
-            Return dlg.Title
-        End Get
-        Set(ByVal value As String)
-            dlg.Title = value
         End Set
     End Property
 

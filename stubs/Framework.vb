@@ -230,7 +230,6 @@ End Class
 Public Class CLE__MENU
     Public App As CLE__APP
     Public oCleComm As Object
-    Public Property LastRunChild As String = ""
 
     Public Sub New(ByVal oApp As CLE__APP)
         App = oApp
@@ -262,8 +261,7 @@ Public Class CLE__MENU
             Next
         End If
         If NTSCStr(strParam) <> "" Then lst.Add(strParam)
-        LastRunChild = String.Join(" | ", lst)
-        If NTSCStr(App.ChildLogFile) <> "" Then File.AppendAllText(App.ChildLogFile, LastRunChild & Environment.NewLine)
+        If NTSCStr(App.ChildLogFile) <> "" Then File.AppendAllText(App.ChildLogFile, String.Join(" | ", lst) & Environment.NewLine)
         App.MsgBoxInfo(App.Tr(Nothing, 130500000000000001, "Qui si aprirebbe il programma |" & strClass & "|" &
                               If(NTSCStr(strTitle) <> "", " (" & strTitle & ")", "") & ", che non fa parte di questa installazione." &
                               vbCrLf & "La chiamata è registrata nel file |" & App.ChildLogFile & "|."))

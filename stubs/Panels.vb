@@ -127,7 +127,7 @@ Public Class NTSXXLIST
     Public edCodvalu As New NTSTextBoxNum With {.Width = 50}
     Public cbTipolistino As New NTSComboBox With {.Width = 110}
     Public dcList As New BindingSource
-    Public grList As New NTSGrid
+    Private grList As New NTSGrid
     Public grvList As New NTSGridView
     Public LcTipo As String = " "
     Public Event VaiScontoCollegato(ByVal sender As Object, ByRef e As NTSEventArgs)
@@ -184,8 +184,8 @@ Public Class NTSXXSCON
     Public edDtval As New NTSTextBoxStr With {.Width = 80}
     Public cbTiposconti As New NTSComboBox With {.Width = 140}
     Public dcScon As New BindingSource
-    Public grScon As New NTSGrid
-    Public grvScon As New NTSGridView
+    Private grScon As New NTSGrid
+    Private grvScon As New NTSGridView
     Public TipoSconto As Integer
     Public SoClasseCli As Integer
     Public SoClasseArt As Integer
@@ -235,9 +235,9 @@ End Class
 Public Class NTSXXPROV
     Inherits NTSXXBASE
     Public WithEvents tlbProvEsci As New NTSBarButtonItem With {.Text = "Esci"}
-    Public dcProv As New BindingSource
-    Public grProv As New NTSGrid
-    Public grvProv As New NTSGridView
+    Private dcProv As New BindingSource
+    Private grProv As New NTSGrid
+    Private grvProv As New NTSGridView
     Public TipoProvv As CLN__STD.TipoProvv
     Public PerCodcage As Integer
     Public PerClasseCli As Integer

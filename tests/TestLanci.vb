@@ -47,10 +47,15 @@ Public Class TestLanci
 
     ' Clicks a button or toolbar item and gives the launch it logged ("" when none).
     Private Function Clic(ByVal frm As FRMTCARTV, ByVal oItem As Object) As String
-        frm.oMenu.LastRunChild = ""
+        File.Delete(frm.oApp.ChildLogFile)
         oItem.PerformClick()
         Application.DoEvents()
-        Return frm.oMenu.LastRunChild
+        Return UltimoLancio(frm)
+    End Function
+
+    ' The last line of the shell's log of launched programs.
+    Private Function UltimoLancio(ByVal frm As FRMTCARTV) As String
+        Return If(File.Exists(frm.oApp.ChildLogFile), File.ReadAllLines(frm.oApp.ChildLogFile).Last(), "")
     End Function
 
     Private Function Messaggio(ByVal frm As FRMTCARTV) As String
@@ -153,9 +158,9 @@ Public Class TestLanci
             frm.tlbSalva.PerformClick()
             Assert.Equal("MAGLIA", Valore("SELECT ar_coddb FROM artico WHERE ar_codart = 'MAGLIA'"))
             Assert.Equal("BSDBDIBA | CLSDBDIBA | DEMO | APRI;" & strChiave, Clic(frm, frm.tlbApriDistintaBase))
-            frm.oMenu.LastRunChild = ""
+            File.Delete(frm.oApp.ChildLogFile)
             GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.edAr_coddb, {EventArgs.Empty})
-            Assert.Equal("BSDBDIBA | CLSDBDIBA | DEMO | APRI;" & "MAGLIA".PadRight(CodartMaxLen) & "," & Date.Today.ToString("dd/MM/yyyy") & ",000000000,000000000", frm.oMenu.LastRunChild)
+            Assert.Equal("BSDBDIBA | CLSDBDIBA | DEMO | APRI;" & "MAGLIA".PadRight(CodartMaxLen) & "," & Date.Today.ToString("dd/MM/yyyy") & ",000000000,000000000", UltimoLancio(frm))
         End Using
     End Sub
 
@@ -239,7 +244,7 @@ Public Class TestLanci
             "INSERT INTO listini (codditt, lc_codart, lc_conto) VALUES ('DEMO', 'MAGLIASR', 9), ('DEMO', 'MAGLIASR', 5); " &
             "INSERT INTO sconti (codditt, so_codart, so_conto) VALUES ('DEMO', 'MAGLIASR', 7), ('DEMO', 'MAGLIASR', 5); " &
             "INSERT INTO provvig (codditt, pe_codart) VALUES ('DEMO', 'MAGLIA')")
-            Assert.Equal({2, 2, 1}, {frm.ceListini.dcList.Count, frm.ceSconti.dcScon.Count, frm.ceProvvig.dcProv.Count})
+            Assert.Equal({2, 2, 1}, {frm.ceListini.dcList.Count, frm.ceSconti.dcScon.Count, CInt(frm.ceProvvig.Controls.OfType(Of NTSGrid).First.DataSource.Count)})
             Dim Conto = Function(dc As BindingSource, strCol As String) NTSCInt(CType(dc.Current, DataRowView)(strCol))
             Dim Collegato = Sub(pn As Control, strTesto As String) pn.Controls.OfType(Of ToolStrip).First.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = strTesto).PerformClick()
             frm.ceListini.dcList.Position = If(Conto(frm.ceListini.dcList, "lc_conto") = 5, 0, 1)
@@ -255,7 +260,7 @@ Public Class TestLanci
             ' The panels follow the current variant.
             frm.tsArtv.SelectedTabPage = frm.NtsTabPage2
             frm.grArtico.CurrentCell = frm.grArtico.Rows(0).Cells("ar_codvar1")
-            Assert.Equal({0, 0, 1}, {frm.ceListini.dcList.Count, frm.ceSconti.dcScon.Count, frm.ceProvvig.dcProv.Count})
+            Assert.Equal({0, 0, 1}, {frm.ceListini.dcList.Count, frm.ceSconti.dcScon.Count, CInt(frm.ceProvvig.Controls.OfType(Of NTSGrid).First.DataSource.Count)})
         End Using
     End Sub
 
