@@ -3,11 +3,7 @@
 Public Class NTSBarManager
     Inherits Component
     Private oForm As Control
-    Public ReadOnly Property Bars As NTSBarCollection
-
-    Public Sub New()
-        Bars = New NTSBarCollection(Me)
-    End Sub
+    Public ReadOnly Property Bars As New NTSCollezione(Of NTSBar)(AddressOf NTSColloca)
 
     ' The manager's bars are docked at the top of this form.
     Public Property Form As Control
@@ -29,23 +25,24 @@ Public Class NTSBarManager
     End Sub
 End Class
 
-Public Class NTSBarCollection
-    Inherits Collection(Of NTSBar)
-    Private ReadOnly oManager As NTSBarManager
+' A collection whose owner takes in each item added to it (bars of a manager, columns of a view).
+Public Class NTSCollezione(Of T)
+    Inherits Collection(Of T)
+    Private ReadOnly aggiungi As Action(Of T)
 
-    Friend Sub New(ByVal manager As NTSBarManager)
-        oManager = manager
+    Friend Sub New(ByVal aggiungi As Action(Of T))
+        Me.aggiungi = aggiungi
     End Sub
 
-    Public Sub AddRange(ByVal bars As NTSBar())
-        For Each b As NTSBar In bars
-            Add(b)
+    Public Sub AddRange(ByVal items As T())
+        For Each item As T In items
+            Add(item)
         Next
     End Sub
 
-    Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As NTSBar)
+    Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As T)
         MyBase.InsertItem(index, item)
-        oManager.NTSColloca(item)
+        aggiungi(item)
     End Sub
 End Class
 

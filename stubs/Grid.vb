@@ -83,36 +83,18 @@ Friend Class NTSCheckCell
     End Function
 End Class
 
-Public Class NTSGridColumnCollection
-    Inherits Collection(Of NTSGridColumn)
-    Private ReadOnly oView As NTSGridView
-
-    Friend Sub New(ByVal view As NTSGridView)
-        oView = view
-    End Sub
-
-    Public Sub AddRange(ByVal cols As NTSGridColumn())
-        For Each c As NTSGridColumn In cols
-            Add(c)
-        Next
-    End Sub
-
-    Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As NTSGridColumn)
-        MyBase.InsertItem(index, item)
-        item.oView = oView
-        item.NTSSync()
-    End Sub
-End Class
-
 Public Class NTSGridView
     Inherits Component
     Friend oMenu As CLE__MENU
     Private oGrid As NTSGrid
     Private strCaption As String = ""
-    Public ReadOnly Property Columns As NTSGridColumnCollection
+    Public ReadOnly Property Columns As NTSCollezione(Of NTSGridColumn)
 
     Public Sub New()
-        Columns = New NTSGridColumnCollection(Me)
+        Columns = New NTSCollezione(Of NTSGridColumn)(Sub(c)
+                                                          c.oView = Me
+                                                          c.NTSSync()
+                                                      End Sub)
     End Sub
 
     Public Property GridControl As NTSGrid
