@@ -15,7 +15,6 @@ Partial Public Class FRMTCARTV
         Dim dtaAppoggio As DataTable = New DataTable
         Dim fraEstensioni As FRMMGANEX = Nothing
         Dim ID As Integer
-        Dim idArticoBase As Integer
 
         Dim myPP As New CLE__CLDP
 
