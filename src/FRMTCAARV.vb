@@ -178,13 +178,12 @@ Partial Public Class FRMTCAARV
                 If strAppoggio <> "" Then
                     If Not oCleArtv.AarvCheckVarianti(strAppoggio, strNewCodart) Then Exit Sub
                     edCodroot.NTSTextDB = strNewCodart
-                    ' With bSelCodiceNoApri set, the chosen code is put in the field and the form
-                    ' closes as confirmed without the OK checks.
+                    ' With bSelCodiceNoApri set, the chosen code is only put in the field: the flag
+                    ' is still True from Load, so the form stays open until the user confirms.
                     If Not oCleArtv.bSelCodiceNoApri Then
                         cmdOk_Click(Me, Nothing)
                     End If
-                    ' A failed check inside cmdOk_Click leaves the flag True, so the form stays
-                    ' open.
+                    ' A failed check inside cmdOk_Click also leaves the flag True.
                     If bAarvAnnullato Then Exit Sub
                 Else
                     Exit Sub

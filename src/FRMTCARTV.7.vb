@@ -14,12 +14,13 @@ Partial Public Class FRMTCARTV
                 ' both fail, the second error is swallowed and the picture keeps its previous
                 ' image.
                 fs = New FileStream(oCleArtv.strImageDir & "\" & edXx_nomefile.Text, FileMode.Open, FileAccess.Read)
-                imArtGif.Image = Image.FromStream(fs)
+                imArtGif.Image = New Bitmap(Image.FromStream(fs))
 
             Catch ex As Exception
                 Try
+                    If fs IsNot Nothing Then fs.Close()
                     fs = New FileStream(edXx_nomefile.Text, FileMode.Open, FileAccess.Read)
-                    imArtGif.Image = Image.FromStream(fs)
+                    imArtGif.Image = New Bitmap(Image.FromStream(fs))
 
                 Catch ex2 As Exception
                 End Try
@@ -27,8 +28,8 @@ Partial Public Class FRMTCARTV
         Catch ex As Exception
             GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         Finally
-            ' Only the stream last assigned to fs is closed here, on every path, including when no
-            ' image could be loaded.
+            ' The picture holds a copy of the image, so the stream is closed here on every path,
+            ' including when no image could be loaded.
             If fs IsNot Nothing Then fs.Close()
         End Try
     End Sub

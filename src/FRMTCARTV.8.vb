@@ -341,6 +341,10 @@ Partial Public Class FRMTCARTV
                 Exit Sub
             End If
 
+            If (oCleArtv.strPrevar = "1" Or oCleArtv.strPrevar = "S") And grvArtico.NTSGetCurrentDataRow Is Nothing Then
+                oApp.MsgBoxErr(oApp.Tr(Me, 130953100000000010, "Posizionarsi su una riga valida nell'analitico a varianti prima di procedere con il ricalcolo dei listini."))
+                Exit Sub
+            End If
             ' The code sent here follows strPrevar, not nNumliv. "N" passes the root untrimmed,
             ' "1" adds variant 1, and "S" adds all three variant codes. Any other value leaves it
             ' empty.
