@@ -58,7 +58,7 @@ Public MustInherit Class NTSXXBASE
         cb.DisplayMember = "val"
     End Sub
 
-    Friend Sub NTSImposta(ByVal oMenu As CLE__MENU, ByVal strCaption As String)
+    Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strModulo As String, ByVal x As Object)
         Me.oMenu = oMenu
         lbTitolo.Text = strCaption
         grv.NTSSetParam(oMenu, strCaption)
@@ -141,10 +141,6 @@ Public Class NTSXXLIST
         opValEur.Checked = True
     End Sub
 
-    Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strModulo As String, ByVal x As Object)
-        NTSImposta(oMenu, strCaption)
-    End Sub
-
     Public Property LcCodart As String
         Get
             Return strCodart
@@ -197,10 +193,6 @@ Public Class NTSXXSCON
         NTSCollegato("Listino collegato", "Posizionarsi su una riga degli sconti.", ckPromo, opValDay, edDtval, Sub(ev) RaiseEvent VaiListinoCollegato(Me, ev))
     End Sub
 
-    Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strModulo As String, ByVal x As Object)
-        NTSImposta(oMenu, strCaption)
-    End Sub
-
     Public Property SoCodart As String
         Get
             Return strCodart
@@ -245,10 +237,6 @@ Public Class NTSXXPROV
 
     Public Sub New()
         NTSComponi("PROVVIG", "pe", tlbProvEsci, New Control() {}, grProv, grvProv, dcProv)
-    End Sub
-
-    Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strModulo As String, ByVal x As Object)
-        NTSImposta(oMenu, strCaption)
     End Sub
 
     Public Property PerCodart As String
