@@ -141,14 +141,6 @@ Partial Public Class FRMTCARTV
     Public Overridable Function Salva() As Boolean
         Try
             If nSetStato <> 1 And Not Modificato() Then Return True
-            If edAr_codart.Text.Trim = "" Then
-                oApp.MsgBoxErr(oApp.Tr(Me, 130953100000000002, "Codice articolo obbligatorio."))
-                Return False
-            End If
-            If edAr_descr.NTSRichiesto And edAr_descr.Text.Trim = "" Then
-                oApp.MsgBoxErr(oApp.Tr(Me, 130953100000000003, "Descrizione articolo obbligatoria."))
-                Return False
-            End If
             If Not oCleArtv.Salva(False) Then Return False
             If Not VarSalva(dcVar1, dsVar1, 1) Then Return False
             If oCleArtv.nNumliv >= 2 AndAlso Not VarSalva(dcVar2, dsVar2, 2) Then Return False

@@ -122,7 +122,6 @@ Public Class NTSTextBox
     Public Property NTSForzaVisZoom As Boolean
     Public Property NTSOldValue As String = ""
     Public Property NTSCaption As String = ""
-    Public Property NTSRichiesto As Boolean
     Public ReadOnly Property Properties As NTSTextBoxProperties
     Public Event NTSZoomGest(ByVal sender As Object, ByRef e As NTSEventArgs)
 
@@ -164,7 +163,6 @@ Public Class NTSTextBox
     End Sub
 
     Public Sub NTSSetRichiesto()
-        NTSRichiesto = True
         BackColor = Color.FromArgb(255, 255, 225)
     End Sub
 
