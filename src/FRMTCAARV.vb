@@ -7,7 +7,6 @@ Partial Public Class FRMTCAARV
 	Public oCallParams As CLE__CLDP
 	Public bAarvAnnullato As Boolean
 	Public Overridable Sub InitControls()
-		Dim strError As String
 		
 		
 		'Disabilita Eventi
@@ -19,7 +18,7 @@ Partial Public Class FRMTCAARV
 			edCodroot.NTSSetParamZoom("ZOOMARTICO")
 			NTSScriptExec("InitControls", Me, Nothing)
 		Catch ex As Exception
-			strError = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+			GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
 		End Try
 		'Abilita Eventi
 		InitControlsBeginEndInit(Me, True)
@@ -51,7 +50,6 @@ Partial Public Class FRMTCAARV
 	End Function
 	
 	Public Overridable Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
-		Dim strError As String
 		Try
 			If edCodroot.Text = "" And edCodbar.Text = "" Then
 				oApp.MsgBoxErr(oApp.Tr(Me, 128802030507114944, "Indicare il codice root o il codice a barre."))
@@ -80,7 +78,7 @@ Partial Public Class FRMTCAARV
 			Me.Close()
 		Catch ex As Exception
 			Me.Cursor = System.Windows.Forms.Cursors.Default
-			strError = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+			GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
 		End Try
 	End Sub
 	
@@ -91,7 +89,6 @@ Partial Public Class FRMTCAARV
 	
     Public Overridable Sub FRMTCAARV_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
 		'NOTA: Se modificate tale evento, ricopiate nell'evento simile di NTSZOOM
-		Dim strError As String
 		
 		Try
 			If edCodroot.Focused() And e.KeyCode = Keys.Enter Then
@@ -105,13 +102,12 @@ Partial Public Class FRMTCAARV
 				End If
 			End If
 		Catch ex As Exception
-            strError = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
 		End Try
 	End Sub
 	
     Public Overridable Sub FRMTCAARV_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 		'NOTA: Se modificate tale evento, ricopiate nell'evento simile di NTSZOOM
-        Dim strError As String
 
         Try
             ' Only a plain F5 opens the zoom. Handled stops the key from going further.
@@ -120,12 +116,11 @@ Partial Public Class FRMTCAARV
                 e.Handled = True
             End If
         Catch ex As Exception
-            strError = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
 	End Sub
 	
     Public Overridable Sub FRMTCAARV_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-		Dim strError As String
 		
 		Try
 			InitControls()
@@ -139,13 +134,12 @@ Partial Public Class FRMTCAARV
 			Me.Cursor = System.Windows.Forms.Cursors.Default
 		Catch ex As Exception
 			Me.Cursor = System.Windows.Forms.Cursors.Default
-			strError = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+			GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
 		End Try
 	End Sub
 	
     Public Overridable Sub Zoom()
         'NOTA: Se modificate tale evento, ricopiate nell'evento simile di NTSZOOM
-        Dim strError As String
 
         Dim cErr As System.Windows.Forms.Control
         Dim oPatch As CLE__PATB
@@ -194,7 +188,7 @@ Partial Public Class FRMTCAARV
                 NTSCallStandardZoom()
             End If
         Catch ex As Exception
-            strError = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
     End Sub
     ''' <summary>
@@ -202,32 +196,29 @@ Partial Public Class FRMTCAARV
     ''' stops without closing.
     ''' </summary>
     Public Overridable Function AarvCheckCodroot() As Boolean
-        Dim strError As String
         Try
             AarvCheckCodroot = oCleArtv.AarvCheckCodroot(Me.edCodroot.Text)
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
-            strError = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
     End Function
 	
     Public Overridable Function AarvCheckCodbar() As Boolean
-        Dim strError As String
         Try
             AarvCheckCodbar = oCleArtv.AarvCheckCodbar(edCodbar.Text)
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
-            strError = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
     End Function
 
     Public Overridable Function ArticoloTC() As Boolean
-        Dim strError As String
         Try
             ArticoloTC = oCleArtv.CheckArticoloTC()
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
-            strError = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
     End Function
 

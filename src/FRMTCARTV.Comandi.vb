@@ -36,8 +36,7 @@ Partial Public Class FRMTCARTV
 
     Public Overridable Sub cmdArtgif2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdArtgif2.Click
         Try
-            Dim nNum As Integer = 2
-            ApriGif(nNum)
+            ApriGif(2)
             ' The view button is only ever enabled here. A blank name leaves its state as it was.
             If edAr_gif2.Text <> "" Then
                 cmdVisGif2.Enabled = True

@@ -38,8 +38,7 @@ Partial Public Class FRMTCARTV
             End If
             Return True
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Function
 
@@ -56,8 +55,7 @@ Partial Public Class FRMTCARTV
             grArtico.DataSource = dcArtico
             Return True
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Function
 
@@ -88,8 +86,7 @@ Partial Public Class FRMTCARTV
             End If
             Return True
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Function
 
@@ -106,8 +103,7 @@ Partial Public Class FRMTCARTV
             grArtico.DataSource = dcArtico
             Return True
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Function
 
@@ -128,15 +124,14 @@ Partial Public Class FRMTCARTV
                     ' characters, then today as dd/MM/yyyy, then two nine-digit zero fields. A
                     ' code shorter than CodartMaxLen is filled with trailing spaces, so the field
                     ' width never varies.
-                    chiave = "APRI;" & strCodart.PadRight(CodartMaxLen).Substring(0, CodartMaxLen) & "," & NTSCDate(Now).ToString("dd/MM/yyyy") & "," & Right(NTSCInt("0").ToString.PadLeft(9, "0"c), 9) & ",000000000"
+                    chiave = "APRI;" & strCodart.PadRight(CodartMaxLen).Substring(0, CodartMaxLen) & "," & Now.ToString("dd/MM/yyyy") & "," & "".PadLeft(9, "0"c) & ",000000000"
                     oMenu.RunChild("BSDBDIBA", "CLSDBDIBA", oApp.Tr(Me, 128557642245856788, "Distinta Base"), DittaCorrente, "", "", Nothing, chiave, True, True)
                 End If
                 e.ZoomHandled = True
             End If
             Exit Sub
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Sub
 
@@ -146,16 +141,14 @@ Partial Public Class FRMTCARTV
             ' The Leave handler must switch it back on.
             Call NTSDisableEnterComeTab()
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Sub
     Public Overridable Sub edAr_note_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles edAr_note.Leave
         Try
             Call NTSEnableEnterComeTab()
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Sub
 
@@ -210,19 +203,14 @@ Partial Public Class FRMTCARTV
             can.strPar2 = strCodart
             can.strPar3 = strDescr
             can.dPar1 = NTSCInt(edAr_codtagl.Text)
-            can.strPar4 = NTSCStr(lbXx_codtagl.Text)
+            can.strPar4 = lbXx_codtagl.Text
 
             oMenu.RunChild("SytaVan", "FRMTCSCOR", "", DittaCorrente, "", "BNMGARMD", can, "", True, True)
             Return True
 
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
-            GoTo uscita
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
-
-uscita:
-
     End Function
 
     Public Overridable Sub ckAr_staetip_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckAr_staetip.CheckedChanged
@@ -230,8 +218,7 @@ uscita:
             ' The conversion field is editable only while the checkbox is checked.
             edAr_converp.Enabled = ckAr_staetip.Checked
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Sub
 
@@ -245,11 +232,9 @@ uscita:
             row = dsArtv.Tables("ARTICO").Rows(dcArtv.Position)
 
             lbClassifica.Text = oCleArtv.GetArtclasDescr(NTSCStr(row("ar_codcla1")).Trim, NTSCStr(row("ar_codcla2")).Trim, NTSCStr(row("ar_codcla3")).Trim, NTSCStr(row("ar_codcla4")).Trim, NTSCStr(row("ar_codcla5")).Trim)
-            row = Nothing
             CaricaClassificazione = True
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Function
     Public Overridable Sub ceListini_VaiScontoCollegato(ByVal sender As Object, ByRef e As NTSEventArgs)
@@ -276,8 +261,7 @@ uscita:
             Next i
 
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Sub
 
@@ -313,8 +297,7 @@ uscita:
             Next i
 
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Sub
     Public Overridable Function DatiCambiati(ByVal str1 As String, ByVal str2 As String) As Boolean
@@ -342,8 +325,7 @@ uscita:
 
             DatiCambiati = False
         Catch ex As Exception
-            Dim msg As String
-            msg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
         End Try
     End Function
 End Class

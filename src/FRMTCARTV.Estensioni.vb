@@ -265,7 +265,7 @@ Partial Public Class FRMTCARTV
         Catch ex As Exception
             ' Errors are reported through GestError and not rethrown. Rows already written before
             ' the failure keep their new values.
-            Dim strApp As String = GestError(ex, Me, "", Me.oApp.InfoError, Me.oApp.ErrorLogFile, True)
+            GestError(ex, Me, "", Me.oApp.InfoError, Me.oApp.ErrorLogFile, True)
         Finally
             dtaAppoggio.Clear()
             dtaAppoggio.Dispose()

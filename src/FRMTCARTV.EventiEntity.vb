@@ -34,7 +34,7 @@ Partial Public Class FRMTCARTV
 
 
         Catch ex As Exception
-            Dim UltimoErrore As String = CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
     End Sub
 

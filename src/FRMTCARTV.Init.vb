@@ -9,10 +9,6 @@ Imports SytaVan.CLN_SQL
 Partial Public Class FRMTCARTV
     Inherits SytaVan.FRM__CHIL
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
     '------------------------------------------
     Function Init(ByRef Menu As CLE__MENU, ByRef Param As CLE__CLDP, Optional ByVal Ditta As String = "", Optional ByRef SharedControls As CLE__EVNT = Nothing) As Boolean
         oMenu = Menu
@@ -213,8 +209,7 @@ Partial Public Class FRMTCARTV
             Me.cbAr_deterior.DisplayMember = "val"
 
         Catch ex As Exception
-            Dim msgErr As String
-            msgErr = CLN__STD.GestError(ex, Me, "", Me.oApp.InfoError, Me.oApp.ErrorLogFile, True)
+            CLN__STD.GestError(ex, Me, "", Me.oApp.InfoError, Me.oApp.ErrorLogFile, True)
         End Try
     End Sub
 End Class

@@ -281,8 +281,7 @@ Partial Public Class FRMTCARTV
             ' Any exception thrown after the glyph block lands here. The steps after the failing
             ' one are skipped, and the error goes to GestError with the application's error log
             ' file.
-            Dim strMsg As String
-            strMsg = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
 
 

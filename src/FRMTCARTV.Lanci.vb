@@ -9,9 +9,6 @@ Imports SytaVan.CLE__APP
 Partial Public Class FRMTCARTV
   Inherits FRM__CHIL
 
-#Region "Dichiarazione Componenti grafici"
-#End Region
-
   Public Overridable Sub tlbDuplica_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbDuplica.ItemClick
     Try
 
@@ -20,9 +17,7 @@ Partial Public Class FRMTCARTV
       End If
 
     Catch ex As Exception
-      Dim context As Object = Me
-      Dim strRitorno As String = GestError(ex, context, "", oApp.InfoError, oApp.ErrorLogFile, True)
-    Finally
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try
 
   End Sub
@@ -34,9 +29,7 @@ Partial Public Class FRMTCARTV
       recordScorte("MODELLO")
 
     Catch ex As Exception
-      Dim context As Object = Me
-      Dim strRitorno As String = GestError(ex, context, "", oApp.InfoError, oApp.ErrorLogFile, True)
-    Finally
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try
 
   End Sub
@@ -46,9 +39,7 @@ Partial Public Class FRMTCARTV
       recordScorte("VARIANTE")
 
     Catch ex As Exception
-      Dim context As Object = Me
-      Dim strRitorno As String = GestError(ex, context, "", oApp.InfoError, oApp.ErrorLogFile, True)
-    Finally
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try
   End Sub
 
@@ -67,9 +58,7 @@ Partial Public Class FRMTCARTV
       oMenu.RunChild("SytaVan", "FRMTCDIPT", "", Me.DittaCorrente, "", "BNTCDIPT", oCledip, "", True, True)
 
     Catch ex As Exception
-      Dim context As Object = Me
-      Dim strRitorno As String = GestError(ex, context, "", oApp.InfoError, oApp.ErrorLogFile, True)
-    Finally
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try
   End Sub
 
@@ -85,9 +74,7 @@ Partial Public Class FRMTCARTV
       oMenu.RunChild("SytaVan", "FRMTCDIPT", "", Me.DittaCorrente, "", "BNTCDIPT", oCledip, "", True, True)
 
     Catch ex As Exception
-      Dim context As Object = Me
-      Dim strRitorno As String = GestError(ex, context, "", oApp.InfoError, oApp.ErrorLogFile, True)
-    Finally
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try
   End Sub
 
@@ -127,11 +114,11 @@ Partial Public Class FRMTCARTV
       If bPresent Then
         ' The code is padded with blanks and then cut to exactly CodartMaxLen characters. For
         ' example, "ABC" with CodartMaxLen 5 becomes "ABC  ", and longer codes are truncated.
-        strParam = "APRI;" & Strings.Left(Me.edAr_codart.Text & "".PadLeft(CodartMaxLen, " "c), CodartMaxLen) & "," & NTSCDate(Now).ToShortDateString & "," & "".PadLeft(9, "0"c) & "," & "".PadLeft(9, "0"c)
+        strParam = "APRI;" & Strings.Left(Me.edAr_codart.Text & "".PadLeft(CodartMaxLen, " "c), CodartMaxLen) & "," & Now.ToShortDateString & "," & "".PadLeft(9, "0"c) & "," & "".PadLeft(9, "0"c)
         oMenu.RunChild("BSDBDIBA", "CLSDBDIBA", oApp.Tr(Me, 128655911495013904, _
                       "Distinta Base"), Me.DittaCorrente, "", "", Nothing, strParam, True, True)
       Else
-        strParam = "NUOV;" & Strings.Left(Me.edAr_codart.Text & "".PadLeft(CodartMaxLen, " "c), CodartMaxLen) & "," & NTSCDate(Now).ToShortDateString & "," & "".PadLeft(9, "0"c) & "," & "".PadLeft(9, "0"c)
+        strParam = "NUOV;" & Strings.Left(Me.edAr_codart.Text & "".PadLeft(CodartMaxLen, " "c), CodartMaxLen) & "," & Now.ToShortDateString & "," & "".PadLeft(9, "0"c) & "," & "".PadLeft(9, "0"c)
         oMenu.RunChild("BSDBDIBA", "CLSDBDIBA", oApp.Tr(Me, 128655910635095122, _
                         "Distinta Base"), Me.DittaCorrente, "", "", Nothing, strParam, True, True)
       End If
@@ -147,10 +134,7 @@ Partial Public Class FRMTCARTV
       End If
 
     Catch ex As Exception
-      Dim context As Object = Me
-      Dim strRitorno As String = GestError(ex, context, "", oApp.InfoError, oApp.ErrorLogFile, True)
-    Finally
-
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try
   End Sub
 
@@ -182,9 +166,7 @@ Partial Public Class FRMTCARTV
       oCleArtv.UpdateArtfasi()
 
     Catch ex As Exception
-      Dim context As Object = Me
-      Dim strRitorno As String = GestError(ex, context, "", oApp.InfoError, oApp.ErrorLogFile, True)
-    Finally
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try
   End Sub
 #End Region
@@ -203,9 +185,7 @@ Partial Public Class FRMTCARTV
       oMenu.RunChild("SytaVan", "FRMMGHLAV", "", Me.DittaCorrente, "", "BNMGARMD", oCledip, "", True, True)
 
     Catch ex As Exception
-      Dim context As Object = Me
-      Dim strRitorno As String = GestError(ex, context, "", oApp.InfoError, oApp.ErrorLogFile, True)
-    Finally
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try
 
   End Sub
@@ -248,8 +228,7 @@ Partial Public Class FRMTCARTV
       oFrmAccessori.ShowDialog()
 
     Catch ex As Exception
-      Dim context As Object = Me
-      Dim strRitorno As String = GestError(ex, context, "", oApp.InfoError, oApp.ErrorLogFile, True)
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     Finally
       ' Disposes the modal form even when opening it failed.
       If Not oFrmAccessori Is Nothing Then oFrmAccessori.Dispose()

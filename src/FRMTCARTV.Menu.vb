@@ -47,7 +47,7 @@ Partial Public Class FRMTCARTV
 				grvArtico.NTSRipristinaRigaCorrenteAfter()
 			End If
 		Catch ex As Exception
-			Dim strProgrammaSaved as String = CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+			CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
 		End Try
 
 	End Sub 'tlbRecordRipristina_ItemClick
@@ -58,7 +58,7 @@ Partial Public Class FRMTCARTV
 #Region "tlbRecordCancella_ItemClick"
 
 	Public Overridable Sub tlbRecordCancella_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbRecordCancella.ItemClick
-        Dim response As DialogResult, strProgrammaSaved As String = "", strArcart As String = ""
+        Dim response As DialogResult, strArcart As String = ""
 		Try
 			If grVar1.Focused Then
 				If grvVar1.NTSGetCurrentDataRow() Is Nothing Then Exit Sub
@@ -133,7 +133,7 @@ Partial Public Class FRMTCARTV
 
 
 		Catch ex As Exception
-			strProgrammaSaved = CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+			CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
 		End Try
 	End Sub 'tlbRecordCancella_ItemClick
 
@@ -143,7 +143,7 @@ Partial Public Class FRMTCARTV
 #Region "tlbBarcode_ItemClick"
 
 	Public Overridable Sub tlbBarcode_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbBarcode.ItemClick
-		Dim oPar As New CLE__CLDP(), strProgrammaSaved As String = ""
+		Dim oPar As New CLE__CLDP()
 		Dim retDs As DataSet = Nothing
 
 		Dim strArcart As String = ""
@@ -208,7 +208,7 @@ Partial Public Class FRMTCARTV
 
             oMenu.RunChild("SytaVan", "FRMMGBARC", "", DittaCorrente, "", "BNMGARMD", oPar, "", True, True)
 		Catch ex As Exception
-			strProgrammaSaved = CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+			CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
 		End Try
 
 	End Sub 'tlbBarcode_ItemClick
@@ -219,7 +219,6 @@ Partial Public Class FRMTCARTV
 
 	Public Overridable Sub tlbOle_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbOle.ItemClick
 		Dim strCodart As String = ""
-        Dim strProgrammaSaved As String = ""
         Dim strParam As String = ""
         Try
             If Not Salva() Then Exit Sub
@@ -253,7 +252,7 @@ Partial Public Class FRMTCARTV
                 oMenu.RunChild("BS__AOLE", "CLS__AOLE", oApp.Tr(Me, 128575012873982601, "Oggetti associati"), DittaCorrente, "", "", Nothing, strParam, True, True)
             End If
         Catch ex As Exception
-            strProgrammaSaved = CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
 
     End Sub 'tlbOle_ItemClick
@@ -293,7 +292,7 @@ Partial Public Class FRMTCARTV
 				' code gets trailing spaces and a longer one is cut off. With a length of 8,
 				' "ABCR42" becomes "ABCR42  ".
 				strCodartF = strCodartF.PadRight(CodartMaxLen).Substring(0, CodartMaxLen)
-				nNumCopie = NTSCInt(1)
+				nNumCopie = 1
 				' The copy count is right-aligned in 9 characters, so 1 becomes eight spaces
 				' followed by "1". Strings.Right keeps only the last 9 characters if the number
 				' were longer.
@@ -308,7 +307,7 @@ Partial Public Class FRMTCARTV
 			End If
 
 		Catch ex As Exception
-			Dim strProgrammaSaved as String = CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+			CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
 		End Try
 
     End Sub 'tlbStampaEtichette_ItemClick
@@ -319,7 +318,7 @@ Partial Public Class FRMTCARTV
 
     Public Overridable Sub tlbRicalcolaListini_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbRicalcolaListini.ItemClick
         Dim ovt As New CLE__CLDP()
-        Dim dQtaDare As Decimal = CDec(0)
+        Dim dQtaDare As Decimal = 0
         Dim strArticoSpez As String = ""
         Try
 
@@ -360,7 +359,7 @@ Partial Public Class FRMTCARTV
 
 			ovt.Ditta = DittaCorrente
 			ovt.strNomProg = "BSTCARTV"
-			ovt.dPar1 = CDec(0)
+			ovt.dPar1 = 0
             ' 0 is sent when euro is selected, otherwise the currency code typed in edCodvalu.
             ovt.dPar2 = NTSCDec(IIf(ceListini.opValEur.Checked, 0, NTSCInt(ceListini.edCodvalu.Text)))
             ovt.dPar3 = NTSCInt(ceListini.grvList.NTSGetCurrentDataRow.Item("lc_fase"))
@@ -377,7 +376,7 @@ Partial Public Class FRMTCARTV
             oMenu.RunChild("SytaVan", "FRMMGRCPR", "", DittaCorrente, "", "BNMGRCPR", ovt, "", True, True)
 
         Catch ex As Exception
-            Dim strProgrammaSaved As String = CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
     End Sub 'tlbRicalcolaListini_ItemClick
 
@@ -387,7 +386,7 @@ Partial Public Class FRMTCARTV
 
 	Public Overridable Sub tlbArticoliMagazzino_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbArticoliMagazzino.ItemClick
         Dim oPar As New CLE__CLDP()
-        Dim strArtic As String = "", strProgrammaSaved As String = ""
+        Dim strArtic As String = ""
         Try
             If Not Salva() Then Exit Sub
             If grvArtico.NTSGetCurrentDataRow Is Nothing Then
@@ -417,7 +416,7 @@ Partial Public Class FRMTCARTV
 
 
         Catch ex As Exception
-            strProgrammaSaved = CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
     End Sub 'tlbArticoliMagazzino_ItemClick
 
