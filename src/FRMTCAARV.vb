@@ -141,14 +141,14 @@ Partial Public Class FRMTCAARV
     Public Overridable Sub Zoom()
         'NOTA: Se modificate tale evento, ricopiate nell'evento simile di NTSZOOM
 
-        Dim cErr As System.Windows.Forms.Control
+        Dim ctrlZoom As System.Windows.Forms.Control
         Dim oPatch As CLE__PATB
         Dim strAppoggio As String = ""
         Dim strNewCodart As String = ""
 
         Try
-            cErr = NTSFindControlForZoom()
-            If cErr Is Nothing Then
+            ctrlZoom = NTSFindControlForZoom()
+            If ctrlZoom Is Nothing Then
                 Exit Sub
             End If
 

@@ -259,7 +259,7 @@ Partial Public Class FRMTCARTV
     End Sub
 
     Public Overridable Sub cmdAggiungi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAggiungi.Click
-        Dim drRowVars1 As DataRow = Nothing
+        Dim drRowVar As DataRow = Nothing
         Dim nLiv As Integer
         Try
             If Var1Salva() = False Then Exit Sub
@@ -312,15 +312,15 @@ Partial Public Class FRMTCARTV
                         End If
                     End If
                     If Me.NTSLastControlFocussed.Equals(grVar1) Then
-                        drRowVars1 = grvVar1.NTSGetCurrentDataRow
+                        drRowVar = grvVar1.NTSGetCurrentDataRow
                         nLiv = 1
                     ElseIf Me.NTSLastControlFocussed.Equals(grVar2) Then
-                        drRowVars1 = grvVar2.NTSGetCurrentDataRow
+                        drRowVar = grvVar2.NTSGetCurrentDataRow
                         nLiv = 2
                     End If
-                    ' nLiv tells Var2Aggiungi which level drRowVars1 came from: 1 for the first
+                    ' nLiv tells Var2Aggiungi which level drRowVar came from: 1 for the first
                     ' grid, 2 for the second.
-                    oCleArtv.Var2Aggiungi(drRowVars1, nLiv)
+                    oCleArtv.Var2Aggiungi(drRowVar, nLiv)
                 Case 3
                     If Var2Salva() = False Then Exit Sub
                     If Var3Salva() = False Then Exit Sub
@@ -353,18 +353,18 @@ Partial Public Class FRMTCARTV
                         End If
                     End If
                     If Me.NTSLastControlFocussed.Equals(grVar1) Then
-                        drRowVars1 = grvVar1.NTSGetCurrentDataRow
+                        drRowVar = grvVar1.NTSGetCurrentDataRow
                         nLiv = 1
                     ElseIf Me.NTSLastControlFocussed.Equals(grVar2) Then
-                        drRowVars1 = grvVar2.NTSGetCurrentDataRow
+                        drRowVar = grvVar2.NTSGetCurrentDataRow
                         nLiv = 2
                     ElseIf Me.NTSLastControlFocussed.Equals(grVar3) Then
-                        drRowVars1 = grvVar3.NTSGetCurrentDataRow
+                        drRowVar = grvVar3.NTSGetCurrentDataRow
                         nLiv = 3
                     End If
                     ' Here nLiv is 1, 2 or 3, matching the grid whose current row is passed in
-                    ' drRowVars1.
-                    oCleArtv.Var3Aggiungi(drRowVars1, nLiv)
+                    ' drRowVar.
+                    oCleArtv.Var3Aggiungi(drRowVar, nLiv)
             End Select
             ' Same closing steps as cmdEsplodi: show the second tab, reload the article grid,
             ' update phases, then accept the shared dataset's changes.

@@ -153,8 +153,8 @@ Partial Public Class FRMTCARTV
     End Sub
 
     Public Overridable Function recordScorte(ByVal strTipo As String) As Boolean
-        Dim can As New CLE__CLDP
-        Dim mod_var_grade As Boolean
+        Dim oCledip As New CLE__CLDP
+        Dim bModello As Boolean
         Dim strCodart As String = ""
         Dim strDescr As String = ""
 
@@ -175,11 +175,11 @@ Partial Public Class FRMTCARTV
 
             Select Case strTipo
                 Case "MODELLO"
-                    mod_var_grade = True
+                    bModello = True
                     strCodart = edAr_codart.Text
                     strDescr = edAr_descr.Text
                 Case "VARIANTE"
-                    mod_var_grade = False
+                    bModello = False
 
                     Select Case oCleArtv.nNumliv
                         Case 1
@@ -197,15 +197,15 @@ Partial Public Class FRMTCARTV
                     strDescr = NTSCStr(grvArtico.NTSGetCurrentDataRow("ar_descr")) & NTSCStr(grvArtico.NTSGetCurrentDataRow("ar_desint"))
             End Select
 
-            can.strPar1 = "BNTCARTV"
+            oCledip.strPar1 = "BNTCARTV"
             ' bPar1 is True for the model and False for a single variant.
-            can.bPar1 = mod_var_grade
-            can.strPar2 = strCodart
-            can.strPar3 = strDescr
-            can.dPar1 = NTSCInt(edAr_codtagl.Text)
-            can.strPar4 = lbXx_codtagl.Text
+            oCledip.bPar1 = bModello
+            oCledip.strPar2 = strCodart
+            oCledip.strPar3 = strDescr
+            oCledip.dPar1 = NTSCInt(edAr_codtagl.Text)
+            oCledip.strPar4 = lbXx_codtagl.Text
 
-            oMenu.RunChild("SytaVan", "FRMTCSCOR", "", DittaCorrente, "", "BNMGARMD", can, "", True, True)
+            oMenu.RunChild("SytaVan", "FRMTCSCOR", "", DittaCorrente, "", "BNMGARMD", oCledip, "", True, True)
             Return True
 
         Catch ex As Exception
@@ -268,7 +268,7 @@ Partial Public Class FRMTCARTV
     Public Overridable Sub ceSconti_VaiListinoCollegato(ByVal sender As Object, ByRef e As NTSEventArgs)
         Dim ar() As String = Nothing
         Dim i As Integer = 0
-        Dim cleCli As New DataTable
+        Dim dtbCli As New DataTable
         Try
             ar = e.Message.Split("§"c)
             tsArtv.SelectedTabPage = NtsTabPage6
@@ -281,11 +281,11 @@ Partial Public Class FRMTCARTV
             ' The list type defaults to "C" and is replaced by the account's an_tipo when the
             ' account is found in ANAGRA.
             ceListini.cbTipolistino.SelectedValue = "C"
-            oMenu.ValCodiceDb(ar(0), DittaCorrente, "ANAGRA", "N", "", cleCli, "", "", "")
-            If cleCli.Rows.Count > 0 Then
-                ceListini.cbTipolistino.SelectedValue = cleCli.Rows(0).Item("an_tipo").ToString
+            oMenu.ValCodiceDb(ar(0), DittaCorrente, "ANAGRA", "N", "", dtbCli, "", "", "")
+            If dtbCli.Rows.Count > 0 Then
+                ceListini.cbTipolistino.SelectedValue = dtbCli.Rows(0).Item("an_tipo").ToString
             End If
-            cleCli.Clear()
+            dtbCli.Clear()
 
             For i = 0 To ceListini.dcList.List.Count - 1
                 ' This is the same inclusive quantity-range match as for discounts, applied to the

@@ -14,9 +14,9 @@ Partial Public Class FRMTCARTV
         Dim bCambiamenti As Boolean = False
         Dim dtaAppoggio As DataTable = New DataTable
         Dim fraEstensioni As FRMMGANEX = Nothing
-        Dim ID As Integer
+        Dim i As Integer
 
-        Dim myPP As New CLE__CLDP
+        Dim oCledip As New CLE__CLDP
 
         Try
 
@@ -44,7 +44,7 @@ Partial Public Class FRMTCARTV
             dtaAppoggio.Rows.Add(Me.dsArtico.Tables("ARTICO").Rows(Me.dcArtico.Position).ItemArray)
 
             fraEstensioni = CType(NTSNewFormModal("FRMMGANEX"), FRMMGANEX)
-            fraEstensioni.Init(Me.oMenu, myPP, Me.DittaCorrente, Nothing)
+            fraEstensioni.Init(Me.oMenu, oCledip, Me.DittaCorrente, Nothing)
             fraEstensioni.InitEntity(Me.oCleArtv)
             ' The dialog works on the row at the current binding position, the same one the
             ' snapshot was copied from.
@@ -191,8 +191,8 @@ Partial Public Class FRMTCARTV
                     ' The loop covers every row, the current one included. All extension fields
                     ' are copied, not only the changed ones, so a value that differs on another
                     ' variant is overwritten even if it was not touched here.
-                    For ID = 0 To dsArtico.Tables("ARTICO").Rows.Count - 1
-                        With dsArtico.Tables("ARTICO").Rows(ID)
+                    For i = 0 To dsArtico.Tables("ARTICO").Rows.Count - 1
+                        With dsArtico.Tables("ARTICO").Rows(i)
                             .Item("ar_xtipo1") = fraEstensioni.edAx_tipo1.Text
                             .Item("ar_xtipo2") = fraEstensioni.edAx_tipo2.Text
                             .Item("ar_xtipo3") = fraEstensioni.edAx_tipo3.Text

@@ -14,13 +14,13 @@ Partial Public Class FRMTCARTV
             ' turn.
             Dim sSplit() As String = e.TipoEvento.Split("|"c)
 
-            Dim [cType] As String
+            Dim strTipo As String
 
             For i = 0 To sSplit.Length - 1
                 ' The tag is the first 10 characters of each segment, so "ASKVISLOG:" matches only
                 ' with its colon.
-                [cType] = sSplit(i).Substring(0, 10)
-                Select Case [cType]
+                strTipo = sSplit(i).Substring(0, 10)
+                Select Case strTipo
                     Case "ASKVISLOG:"
                         If oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 130245900853993191, "Attenzione!" & vbCrLf & _
                                                         "Esistono varianti per le quali NON sono stati generati i Barcode." & vbCrLf & _

@@ -317,7 +317,7 @@ Partial Public Class FRMTCARTV
 #Region "tlbRicalcolaListini_ItemClick"
 
     Public Overridable Sub tlbRicalcolaListini_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbRicalcolaListini.ItemClick
-        Dim ovt As New CLE__CLDP()
+        Dim oPar As New CLE__CLDP()
         Dim dQtaDare As Decimal = 0
         Dim strArticoSpez As String = ""
         Try
@@ -357,23 +357,23 @@ Partial Public Class FRMTCARTV
             End Select
 
 
-			ovt.Ditta = DittaCorrente
-			ovt.strNomProg = "BSTCARTV"
-			ovt.dPar1 = 0
+			oPar.Ditta = DittaCorrente
+			oPar.strNomProg = "BSTCARTV"
+			oPar.dPar1 = 0
             ' 0 is sent when euro is selected, otherwise the currency code typed in edCodvalu.
-            ovt.dPar2 = NTSCDec(IIf(ceListini.opValEur.Checked, 0, NTSCInt(ceListini.edCodvalu.Text)))
-            ovt.dPar3 = NTSCInt(ceListini.grvList.NTSGetCurrentDataRow.Item("lc_fase"))
-            ovt.dPar4 = 1
+            oPar.dPar2 = NTSCDec(IIf(ceListini.opValEur.Checked, 0, NTSCInt(ceListini.edCodvalu.Text)))
+            oPar.dPar3 = NTSCInt(ceListini.grvList.NTSGetCurrentDataRow.Item("lc_fase"))
+            oPar.dPar4 = 1
             ' dQtaDare is never changed in this method, so this always passes 0.
-            ovt.dPar5 = dQtaDare
-            ovt.strPar1 = strArticoSpez
+            oPar.dPar5 = dQtaDare
+            oPar.strPar1 = strArticoSpez
             ' ToShortDateString formats with the current culture, so the receiving form sees the
             ' date in the user's regional format.
-            ovt.strPar2 = NTSCDate(ceListini.grvList.NTSGetCurrentDataRow.Item("lc_datagg")).ToShortDateString
-            ovt.strPar3 = NTSCStr(ceListini.grvList.NTSGetCurrentDataRow.Item("lc_unmis"))
-            ovt.strPar4 = NTSCStr(ceListini.grvList.NTSGetCurrentDataRow.Item("lc_netto"))
+            oPar.strPar2 = NTSCDate(ceListini.grvList.NTSGetCurrentDataRow.Item("lc_datagg")).ToShortDateString
+            oPar.strPar3 = NTSCStr(ceListini.grvList.NTSGetCurrentDataRow.Item("lc_unmis"))
+            oPar.strPar4 = NTSCStr(ceListini.grvList.NTSGetCurrentDataRow.Item("lc_netto"))
 
-            oMenu.RunChild("SytaVan", "FRMMGRCPR", "", DittaCorrente, "", "BNMGRCPR", ovt, "", True, True)
+            oMenu.RunChild("SytaVan", "FRMMGRCPR", "", DittaCorrente, "", "BNMGRCPR", oPar, "", True, True)
 
         Catch ex As Exception
             CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
