@@ -4,11 +4,6 @@ Partial Public Class FRMTCARTV
     Inherits FRM__CHIL
 #Region " Codice generato dalla Classe "
 
-    ''' <summary>
-    ''' These six values are fixed when the form is created. Nothing in this class assigns them
-    ''' afterwards, so the read-only properties below always return them. To change what a caller
-    ''' sees, edit the initializer here.
-    ''' </summary>
     Private Moduli_P As Integer = 0
     Private ModuliExt_P As Integer = 4
     Private ModuliSup_P As Integer = 0
@@ -23,9 +18,6 @@ Partial Public Class FRMTCARTV
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' components is disposed only when disposing is True, that is, on an explicit Dispose
-        ' call. During finalization managed objects must not be touched. MyBase.Dispose runs in
-        ' both cases, so the base form always releases its own resources.
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
@@ -34,26 +26,12 @@ Partial Public Class FRMTCARTV
 
     'Componenti necessari per Collegamento dati e gestione dell'Editing. 
     Protected WithEvents dcArtv As New BindingSource     'Collegamento dati per TIPI CARTELLE
-    ''' <summary>
-    ''' Stays 0 until an image size is stored, so code that reads it must handle 0.
-    ''' </summary>
     Protected nDimensioneImmagine As Integer = 0   'Memorizza la dimensione impostata per l'immagine
-    ''' <summary>
-    ''' Each variant has its own BindingSource, so its current position and record move
-    ''' independently of the other variants and of dcArtv.
-    ''' </summary>
     Protected WithEvents dcVar1 As New BindingSource  'Collegamento per i dati relativi alla Variante 1
     Protected WithEvents dcVar2 As New BindingSource  'Collegamento per i dati relativi alla Variante 2
     Protected WithEvents dcVar3 As New BindingSource  'Collegamento per i dati relativi alla Variante 3
-    ''' <summary>
-    ''' Declared WithEvents like the other binding sources, so handlers can react to its events such
-    ''' as a change of current record.
-    ''' </summary>
     Protected WithEvents dcArtico As New BindingSource
 
-    ''' <summary>
-    ''' Read-only by design: callers can query the value but cannot change it from outside the form.
-    ''' </summary>
     Public ReadOnly Property Moduli() As Integer
         Get
             Return Moduli_P

@@ -1,20 +1,10 @@
 Partial Public Class FRMTCARTV
     Inherits FRM__CHIL
 
-    ''' <summary>
-    ''' Every control here is declared WithEvents, so methods with a Handles clause bind to
-    ''' whatever instance the field holds. Assigning a new control moves those handlers to it,
-    ''' and setting the field to Nothing detaches them.
-    ''' </summary>
     Public WithEvents ckAr_inesaur As SytaVan.NTSCheckBox
     Public WithEvents ckAr_pesoca As SytaVan.NTSCheckBox
     Public WithEvents ckAr_stalist As SytaVan.NTSCheckBox
     Public WithEvents lbAr_pesolor As SytaVan.NTSLabel
-    ''' <summary>
-    ''' The declared type decides which members callers and handlers can use. Changing
-    ''' NTSTextBoxNum to NTSTextBoxStr, or the reverse, breaks any code that relies on members
-    ''' of the old type.
-    ''' </summary>
     Public WithEvents edAr_pesolor As SytaVan.NTSTextBoxNum
     Public WithEvents lbAr_pesonet As SytaVan.NTSLabel
     Public WithEvents edAr_pesonet As SytaVan.NTSTextBoxNum
@@ -54,11 +44,6 @@ Partial Public Class FRMTCARTV
     Public WithEvents edAr_codalt As SytaVan.NTSTextBoxStr
     Public WithEvents edAr_descr As SytaVan.NTSTextBoxStr
     Public WithEvents edAr_codart As SytaVan.NTSTextBoxStr
-    ''' <summary>
-    ''' The price-list, discount and commission sections have their own control types rather
-    ''' than plain grids. Code reaching them through these fields depends on those specific
-    ''' types.
-    ''' </summary>
     Public WithEvents ceListini As SytaVan.NTSXXLIST
     Public WithEvents ceSconti As SytaVan.NTSXXSCON
     Public WithEvents ceProvvig As SytaVan.NTSXXPROV
@@ -92,9 +77,5 @@ Partial Public Class FRMTCARTV
     Public WithEvents NtsTabPage1 As SytaVan.NTSTabPage
     Public WithEvents pnTabpagElencoVar As SytaVan.NTSPanel
     Public WithEvents pnTabpagAnaliticoVar As SytaVan.NTSPanel
-    ''' <summary>
-    ''' These fields are Public, so code outside this form can read them or replace the control.
-    ''' A replacement rebinds any Handles handlers for that field to the new instance.
-    ''' </summary>
     Public WithEvents grVar1 As SytaVan.NTSGrid
 End Class

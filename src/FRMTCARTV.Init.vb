@@ -37,8 +37,6 @@ Partial Public Class FRMTCARTV
             oApp.MsgBoxErr(oApp.Tr(Me, 128550728307822408, "ERRORE in fase di creazione Entity:") & vbNewLine & perr)
             Return False
         Else
-            ' With Option Strict Off this is a late-bound conversion. An object of another type
-            ' fails here at run time, not at compile time.
             Me.oCleArtv = p
         End If
         ' Controllo remoting
@@ -58,8 +56,6 @@ Partial Public Class FRMTCARTV
     End Function
     '-------------------------------------------------------
     Public Overridable Sub CaricaCombo()
-        ' In VB, "Dim a, b As New DataTable" gives each variable its own DataTable, so every combo
-        ' gets a separate source.
         Dim dtbPerragg, dtbFlricmar, dtbUmintra2 As New DataTable
         Dim dtbPolriord, dtbUmpdapr As New DataTable
         Dim dtbTipoopz, dtbGescomm, dtbUmdapr, dtbUmdapra, dtbUmpdapra As New DataTable

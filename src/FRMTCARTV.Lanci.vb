@@ -191,7 +191,7 @@ Partial Public Class FRMTCARTV
   End Sub
 #End Region
 
-#Region "lancio Accessori Succedanei2"
+#Region "lancio Accessori Succedanei"
 
   Public Overridable Sub tlbAccessoriSuccedanei_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbAccessoriSuccedanei.ItemClick
     Dim oFrmAccessori As FRMMGARTA

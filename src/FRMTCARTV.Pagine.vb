@@ -1,4 +1,4 @@
-#Region "Modulo FRMTCARTV: anagrafica articoli, partial class side: pagine %%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%"
+#Region "Modulo FRMTCARTV: anagrafica articoli, pagine %%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%%"
 Partial Public Class FRMTCARTV
     Inherits SytaVan.FRM__CHIL
 
@@ -7,11 +7,6 @@ Partial Public Class FRMTCARTV
 
     'INIZIO $$$$$$$ Variabili $$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$$
     Public WithEvents NtsTabPage5 As NTSTabPage
-    ''' <summary>
-    ''' WithEvents lets methods with a Handles clause on these fields receive the controls' events.
-    ''' Assigning another control to a field moves those handlers to the new instance and detaches
-    ''' them from the old one. Setting a field to Nothing stops those events.
-    ''' </summary>
     Public WithEvents pnTabpag3 As NTSPanel
     Public WithEvents NtsTabPage6 As NTSTabPage
     Public WithEvents pnTabpag4 As NTSPanel
@@ -44,10 +39,6 @@ Partial Public Class FRMTCARTV
     Public WithEvents lbAr_magprod As NTSLabel
     Public WithEvents edAr_magprod As NTSTextBoxNum
     Public WithEvents NtsTabPage11 As NTSTabPage
-    ''' <summary>
-    ''' The full SytaVan qualifier names the same type as the short NTSPanel used elsewhere, because
-    ''' this class sits inside the SytaVan namespace.
-    ''' </summary>
     Public WithEvents pnTop As SytaVan.NTSPanel
     Public WithEvents fmUnitamisura As NTSGroupBox
     Public WithEvents edAr_unmis As NTSTextBoxStr
@@ -59,11 +50,6 @@ Partial Public Class FRMTCARTV
     Public WithEvents edAr_unmis2 As NTSTextBoxStr
     Public WithEvents edAr_qtacon2 As NTSTextBoxNum
     Public WithEvents lbAr_confez2 As NTSLabel
-    ''' <summary>
-    ''' These fields are Public, so code outside this form can read them and also replace them.
-    ''' Replacing one rewires its Handles handlers as described above, but does not move the control
-    ''' in the form's layout.
-    ''' </summary>
     Public WithEvents pnTabpag1Right As SytaVan.NTSPanel
     Public WithEvents lbXx_numecr As NTSLabel
     Public WithEvents fmIntrastat As NTSGroupBox
