@@ -25,19 +25,19 @@ Partial Public Class FRMTCARTV
         ' window can be shrunk to.
         Me.InitializeComponent()
         MyBase.MinimumSize = MyBase.Size
-        Dim p As Object
-        Dim perr As String
-        perr = ""
-        p = Nothing
+        Dim oEntity As Object
+        Dim strErrore As String
+        strErrore = ""
+        oEntity = Nothing
 
-        ' The business module is loaded by name at run time. On failure the error text from perr
+        ' The business module is loaded by name at run time. On failure the error text from strErrore
         ' is shown and Init returns False before any remoting lookup or handler wiring, so
         ' oCleArtv stays Nothing.
-        If Not CLN__STD.NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNTCARTV", "BETCARTV", p, perr, False) Then
-            oApp.MsgBoxErr(oApp.Tr(Me, 128550728307822408, "ERRORE in fase di creazione Entity:") & vbNewLine & perr)
+        If Not CLN__STD.NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNTCARTV", "BETCARTV", oEntity, strErrore, False) Then
+            oApp.MsgBoxErr(oApp.Tr(Me, 128550728307822408, "ERRORE in fase di creazione Entity:") & vbNewLine & strErrore)
             Return False
         Else
-            Me.oCleArtv = p
+            Me.oCleArtv = oEntity
         End If
         ' Controllo remoting
         bRemoting = Menu.Remoting("BNTCARTV", strRemoteServer, strRemotePort)
